@@ -678,7 +678,7 @@ Public Class frmMST002
 
             Me.ShowDialog()
         Catch ex As Exception
-            G_fncMsgBox("E0001", Me.Text, ex.Message)
+            G_fncMsgBox(Me.Text & G_MSG_CD_E0001 & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         End Try
         ' The result is returned even when showing the form failed, so the caller must check
         ' blnReturn.

@@ -126,7 +126,7 @@ Partial Public Class frmREG011
 
                 ' The copy keeps the max branch + 1 in the field, unlike insert mode, which clears
                 ' it after display.
-                Case MODE.KIND_COPY
+                Case MODE.VERSION_UP
                     '複写時は最大の枝番+1を取得
                     iedEstNo2.Text = P_fncGetMaxNo2(iedEstNo1.Text, icoSrcKindDivision.Text, True)
                     P_fncDisp(iedEstNo1.Text, iedEstNo2.Text)

@@ -97,9 +97,9 @@ Partial Public Class frmREG011
                     Select Case F_Mode
                         Case MODE.INSERT
                             .Text = String.Format(P_TITLE, "新規入力")
-                        Case MODE.KIND_INS
+                        Case MODE.EST_REF
                             .Text = String.Format(P_TITLE, "見積参照")
-                        Case MODE.KIND_INSD
+                        Case MODE.KIND_INS
                             .Text = String.Format(P_TITLE, "構成品追加")
                         Case MODE.VERSION_UP
                             .Text = String.Format(P_TITLE, "２回目以降")

@@ -348,7 +348,7 @@ Partial Public Class frmREG011
             ' The first formal name gets the default setting only when the customer code is
             ' editable and the customer is unsettled.
             If iedCustCd.Enabled AndAlso stcCust.bytUnsettleFlg = 1 Then  'アクティブ代理未清算客先の場合.
-                Call G_fncSetInputManConfig(iedFormalNm1)
+                Call G_fncSetInputManConfig(iedFormalNm1, 0)
             Else
                 Call G_fncSetInputManConfig(iedFormalNm1, 2)
             End If

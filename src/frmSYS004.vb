@@ -6,6 +6,12 @@ Imports TORVAVIK.Common.Utility.UtilString
 ''' </summary>
 Public Class frmSYS004
 
+    ''' <summary>
+    ''' パスワードを変更する氏名コード（空の時はログインユーザー）
+    ''' </summary>
+    Friend F_No1 As String = ""
+    Private P_blnUpdateFlg As Boolean
+
 #Region " 初期処理 "
     ''' <summary>
     ''' フォームロード

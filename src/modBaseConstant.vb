@@ -194,4 +194,35 @@ Public Module modBaseConstant
 
 #End Region
 
+#Region "画面・帳票の区分"
+    ''' <summary>
+    ''' 見積書の明細順 (rptREG011: 1 = グループ順)
+    ''' </summary>
+    Public Enum Const_Report As Byte
+        ESTIMATION_NO_ITEM = 0
+        ESTIMATION = 1
+    End Enum
+
+    ''' <summary>
+    ''' G_fncSetInputManConfig の設定区分 (1 = 必須入力)
+    ''' </summary>
+    Public Enum IME_MODE As Byte
+        ToHiragana = 1
+    End Enum
+
+    ''' <summary>
+    ''' G_fncControlEnabled の設定区分 (0 = 入力可)
+    ''' </summary>
+    Public Enum e_ModeKbn As Byte
+        検索モード = 0
+    End Enum
+
+    ''' <summary>
+    ''' G_fncSqlToSheet の行高さ (-1 = 変更しない)
+    ''' </summary>
+    Public Enum SearchMode As Integer
+        CellLock = -1
+    End Enum
+#End Region
+
 End Module

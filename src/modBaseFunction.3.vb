@@ -58,10 +58,10 @@ Partial Public Module modBaseFunction
                 ' IsNumeric again there.
                 If strPriceCalcStr <> "" Then
                     ' The three rounding modes make the same formula call and differ only in the
-                    ' helper. Every mode other than ROUNDUP and ROUNDDOWN, ROUND included, falls
+                    ' helper. Every mode other than CEIL and FLOOR, ROUND included, falls
                     ' to DecRound. intPos is passed through unchanged.
                     Select Case bytTaxRound
-                        Case TAX_ROUND.ROUNDUP
+                        Case TAX_ROUND.CEIL
                             lngA = DecCeil(G_fncCalcFormula(strPriceCalcStr _
                                             , strA _
                                             , strB _
@@ -74,7 +74,7 @@ Partial Public Module modBaseFunction
                                             , intPos)
 
 
-                        Case TAX_ROUND.ROUNDDOWN
+                        Case TAX_ROUND.FLOOR
                             lngA = DecFloor(G_fncCalcFormula(strPriceCalcStr _
                                             , strA _
                                             , strB _
@@ -101,10 +101,10 @@ Partial Public Module modBaseFunction
                     ' Without a formula the amount is quantity times price, e.g. 3 × 120.5 = 361.5
                     ' before rounding at intPos.
                     Select Case bytTaxRound
-                        Case TAX_ROUND.ROUNDUP
+                        Case TAX_ROUND.CEIL
                             lngA = DecCeil(UtilNumber.ToDouble(intQuantity) * dblUnitPrice, intPos)
 
-                        Case TAX_ROUND.ROUNDDOWN
+                        Case TAX_ROUND.FLOOR
                             lngA = DecFloor(UtilNumber.ToDouble(intQuantity) * dblUnitPrice, intPos)
                         Case Else
                             lngA = DecRound(UtilNumber.ToDouble(intQuantity) * dblUnitPrice, intPos)

@@ -160,6 +160,44 @@ Partial Public Module modBaseFunction
     End Function
 
     ''' <summary>
+    ''' ｺﾝﾄﾛｰﾙの入力値クリア
+    ''' </summary>
+    ''' <returns>
+    ''' True: 成功
+    ''' False: 失敗
+    ''' </returns>
+    Public Function G_fncClearControl(ByRef objArgs As System.Windows.Forms.Control) As Boolean
+        Try
+            G_fncClearControl = C_FALSE
+
+            For Each stsControl As Control In objArgs.Controls
+                Select Case True
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.EditEx
+                        stsControl.Text = ""
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.ComboEx
+                        CType(stsControl, TORVAVIK.Win.Controls.ComboEx).SelectedIndex = -1
+                        stsControl.Text = ""
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.NumberEx
+                        CType(stsControl, TORVAVIK.Win.Controls.NumberEx).Value = Nothing
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.DateEx
+                        CType(stsControl, TORVAVIK.Win.Controls.DateEx).Value = Nothing
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.MaskEx
+                        CType(stsControl, TORVAVIK.Win.Controls.MaskEx).Value = ""
+                    Case TypeOf stsControl Is TORVAVIK.Win.Controls.CheckBoxEx
+                        CType(stsControl, TORVAVIK.Win.Controls.CheckBoxEx).Checked = False
+                    Case stsControl.HasChildren
+                        Call G_fncClearControl(stsControl)
+                End Select
+            Next
+
+            G_fncClearControl = C_TRUE
+
+        Catch objException As Exception
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>
     ''' InputManコントロールの属性設定
     ''' </summary>
     ''' <returns>
