@@ -25,9 +25,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Friend m_clrDisabledFore As Color = Color.Empty
         Friend m_blnEnabled As Boolean = True
         Friend m_enmAlignVertical As AlignVertical = AlignVertical.Inherit
-        Friend m_enmAlignHorizontal As AlignHorizontal = AlignHorizontal.Inherit
         Friend m_enmImeMode As ImeMode = ImeMode.Inherit
-        Friend m_objTag As Object
         Friend BorderLeft As BorderLine
         Friend BorderTop As BorderLine
         Friend BorderRight As BorderLine
@@ -131,7 +129,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Public Property ForeColor() As Color
             Get
                 If Not m_clrFore.IsEmpty Then Return m_clrFore
-                If Not Column.m_clrFore.IsEmpty Then Return Column.m_clrFore
                 Return Sheet.ForeColor
             End Get
             Set(ByVal value As Color)
@@ -185,17 +182,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Set
         End Property
 
-        Public Property AlignHorizontal() As AlignHorizontal
-            Get
-                If m_enmAlignHorizontal <> AlignHorizontal.Inherit Then Return m_enmAlignHorizontal
-                Return m_objRow.m_enmAlignHorizontal
-            End Get
-            Set(ByVal value As AlignHorizontal)
-                m_enmAlignHorizontal = value
-                Changed()
-            End Set
-        End Property
-
         Public Property ImeMode() As ImeMode
             Get
                 If m_enmImeMode <> ImeMode.Inherit Then Return m_enmImeMode
@@ -206,15 +192,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Set
         End Property
 
-        Public Property Tag() As Object
-            Get
-                Return m_objTag
-            End Get
-            Set(ByVal value As Object)
-                m_objTag = value
-            End Set
-        End Property
-
+        Public Property Tag As Object
         ''' <summary>Copies the settings (not the value) of another cell.</summary>
         Friend Sub CopyFormatFrom(ByVal other As Cell)
             m_objEditor = other.m_objEditor
@@ -224,7 +202,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             m_clrDisabledFore = other.m_clrDisabledFore
             m_blnEnabled = other.m_blnEnabled
             m_enmAlignVertical = other.m_enmAlignVertical
-            m_enmAlignHorizontal = other.m_enmAlignHorizontal
             m_enmImeMode = other.m_enmImeMode
             BorderLeft = other.BorderLeft
             BorderTop = other.BorderTop
@@ -244,11 +221,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Friend m_intWidth As Integer = 80
         Friend m_blnHidden As Boolean
         Friend m_clrBack As Color = Color.Empty
-        Friend m_clrFore As Color = Color.Empty
         Friend m_clrDisabledBack As Color = Color.Empty
         Friend m_objEditor As CellEditor
-        Friend m_enmImeMode As ImeMode = ImeMode.NoControl
-        Friend m_objTag As Object
         ''' <summary>The header value of each header row.</summary>
         Friend ReadOnly HeaderValues As New List(Of Object)
 
@@ -287,17 +261,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Set
         End Property
 
-        Public Property ForeColor() As Color
-            Get
-                If Not m_clrFore.IsEmpty Then Return m_clrFore
-                Return m_objSheet.ForeColor
-            End Get
-            Set(ByVal value As Color)
-                m_clrFore = value
-                m_objSheet.CellChanged()
-            End Set
-        End Property
-
         Public Property DisabledBackColor() As Color
             Get
                 If Not m_clrDisabledBack.IsEmpty Then Return m_clrDisabledBack
@@ -320,33 +283,17 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Set
         End Property
 
-        Public Property ImeMode() As ImeMode
-            Get
-                Return m_enmImeMode
-            End Get
-            Set(ByVal value As ImeMode)
-                m_enmImeMode = value
-            End Set
-        End Property
-
-        Public Property Tag() As Object
-            Get
-                Return m_objTag
-            End Get
-            Set(ByVal value As Object)
-                m_objTag = value
-            End Set
-        End Property
+        Public Property ImeMode As ImeMode = ImeMode.NoControl
+        Public Property Tag As Object
 
         Friend Sub CopySettingsFrom(ByVal other As Column)
             m_intWidth = other.m_intWidth
             m_blnHidden = other.m_blnHidden
             m_clrBack = other.m_clrBack
-            m_clrFore = other.m_clrFore
             m_clrDisabledBack = other.m_clrDisabledBack
             m_objEditor = other.m_objEditor
-            m_enmImeMode = other.m_enmImeMode
-            m_objTag = other.m_objTag
+            ImeMode = other.ImeMode
+            Tag = other.Tag
         End Sub
     End Class
 
@@ -360,7 +307,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Friend m_objEditor As CellEditor
         Friend m_enmAlignHorizontal As AlignHorizontal = AlignHorizontal.Inherit
         Friend m_objFont As Font
-        Friend m_objTag As Object
 
         Friend Sub New(ByVal objSheet As Sheet, ByVal intColumns As Integer)
             m_objSheet = objSheet
@@ -369,15 +315,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Next
         End Sub
 
-        Public Property Tag() As Object
-            Get
-                Return m_objTag
-            End Get
-            Set(ByVal value As Object)
-                m_objTag = value
-            End Set
-        End Property
-
+        Public Property Tag As Object
         ''' <summary>The row height in pixels; rows never set take the sheet's row height.</summary>
         Public Property Height() As Integer
             Get
@@ -432,13 +370,10 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>True when the row, or a cell of it, is selected in the sheet.</summary>
-        Public Property Selected() As Boolean
+        Public ReadOnly Property Selected() As Boolean
             Get
                 Return m_objSheet.IsRowSelected(m_intIndex)
             End Get
-            Set(ByVal value As Boolean)
-                m_objSheet.SelectRow(m_intIndex, value)
-            End Set
         End Property
 
         ''' <summary>The height that shows every line of the row's visible cells.</summary>
@@ -480,12 +415,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 Return m_objSheet.m_lstColumns(index)
             End Get
         End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_objSheet.m_lstColumns.Count
-            End Get
-        End Property
     End Class
 
     ''' <summary>The rows of a sheet, by index.</summary>
@@ -502,12 +431,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     Throw New ArgumentOutOfRangeException("index", index, "No such row.")
                 End If
                 Return m_objSheet.m_lstRows(index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_objSheet.m_lstRows.Count
             End Get
         End Property
 
@@ -537,18 +460,15 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Get
             Set(ByVal value As Object)
                 m_objColumn.HeaderValues(m_intRow) = If(value, "")
-                m_objColumn.m_objSheet.HeaderChanged()
+                m_objColumn.m_objSheet.CellChanged()
             End Set
         End Property
 
         ''' <summary>The header text as shown.</summary>
-        Public Property Caption() As String
+        Public ReadOnly Property Caption() As String
             Get
                 Return Convert.ToString(m_objColumn.HeaderValues(m_intRow))
             End Get
-            Set(ByVal value As String)
-                Me.Value = value
-            End Set
         End Property
     End Class
 
@@ -557,7 +477,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Private ReadOnly m_objSheet As Sheet
         Private m_intMaxRows As Integer = 1
         Private m_objFont As Font
-        Private m_blnAllowResize As Boolean = True
         Friend ReadOnly Merges As New List(Of Range)
 
         Public Event HeaderClick As ClickEventHandler
@@ -612,22 +531,13 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>Whether the user may drag column widths.</summary>
-        Public Property AllowResize() As Boolean
-            Get
-                Return m_blnAllowResize
-            End Get
-            Set(ByVal value As Boolean)
-                m_blnAllowResize = value
-                m_objSheet.LayoutChanged()
-            End Set
-        End Property
-
+        Public Property AllowResize As Boolean = True
         ''' <summary>Shows the header cells of the range as one; the top-left one gives the text.</summary>
         Public Sub Merge(ByVal range As Range)
             Dim objRange As Range = range.Resolve(m_objSheet.MaxColumns, m_intMaxRows)
             Merges.RemoveAll(Function(r) r.Intersects(objRange))
             If objRange.FirstColumn <> objRange.LastColumn OrElse objRange.FirstRow <> objRange.LastRow Then Merges.Add(objRange)
-            m_objSheet.HeaderChanged()
+            m_objSheet.CellChanged()
         End Sub
 
         Friend Function MergeAt(ByVal intCol As Integer, ByVal intRow As Integer) As Range
@@ -659,10 +569,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
     Public Class RowHeaders
         Private ReadOnly m_objSheet As Sheet
         Private m_blnVisible As Boolean = True
-        Private m_blnHighLight As Boolean
         Private m_objFont As Font
-        Private m_blnAllowResize As Boolean = True
-
         Public Event HeaderDoubleClick As ClickEventHandler
 
         Friend Sub New(ByVal objSheet As Sheet)
@@ -680,15 +587,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>Whether the header of the active row is drawn highlighted.</summary>
-        Public Property HighLight() As Boolean
-            Get
-                Return m_blnHighLight
-            End Get
-            Set(ByVal value As Boolean)
-                m_blnHighLight = value
-                m_objSheet.CellChanged()
-            End Set
-        End Property
+        Public Property HighLight As Boolean
 
         Public Property Font() As Font
             Get
@@ -701,15 +600,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>Whether the user may drag row heights.</summary>
-        Public Property AllowResize() As Boolean
-            Get
-                Return m_blnAllowResize
-            End Get
-            Set(ByVal value As Boolean)
-                m_blnAllowResize = value
-                m_objSheet.LayoutChanged()
-            End Set
-        End Property
+        Public Property AllowResize As Boolean = True
 
         Friend Sub OnHeaderDoubleClick(ByVal e As ClickEventArgs)
             RaiseEvent HeaderDoubleClick(m_objSheet, e)
@@ -722,10 +613,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
 
         Public Sub Add(ByVal key As Keys, ByVal actions As Integer())
             m_dicKeys(key) = If(actions, New Integer() {})
-        End Sub
-
-        Public Sub Remove(ByVal key As Keys)
-            m_dicKeys.Remove(key)
         End Sub
 
         Default Public ReadOnly Property Item(ByVal key As Keys) As Integer()

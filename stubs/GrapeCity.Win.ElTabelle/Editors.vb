@@ -68,10 +68,8 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' </summary>
     Public Class TextEditor
         Inherits CellEditor
-
         Private m_intMaxLength As Integer = 0
         Private m_strFormat As String = ""
-
         ''' <summary>Most characters (or bytes) the text may have; 0 for no limit.</summary>
         Public Property MaxLength() As Integer
             Get
@@ -121,7 +119,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' <summary>Read-only text; UseAmpersand shows "&amp;x" as an underlined mnemonic, so a lone "&amp;" is not shown.</summary>
     Public Class LabelEditor
         Inherits CellEditor
-
         Public Property WordWrap As Boolean = True
         Public Property UseAmpersand As Boolean = True
 
@@ -150,7 +147,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' <summary>A check box: the value is True or False.</summary>
     Public Class CheckBoxEditor
         Inherits CellEditor
-
         Friend Overrides Function Display(ByVal value As Object) As String
             Return If(ToBool(value), "True", "False")
         End Function
@@ -184,12 +180,12 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' </summary>
     Public Class NumberFormat
         Private ReadOnly m_strPattern As String
-        Private ReadOnly m_strPositivePrefix As String
-        Private ReadOnly m_strPositiveSuffix As String
-        Private ReadOnly m_strNegativePrefix As String
-        Private ReadOnly m_strNegativeSuffix As String
-        Private ReadOnly m_strZero As String
-        Private ReadOnly m_strNull As String
+        Friend ReadOnly Property PositivePrefix As String
+        Friend ReadOnly Property PositiveSuffix As String
+        Friend ReadOnly Property NegativePrefix As String
+        Friend ReadOnly Property NegativeSuffix As String
+        Friend ReadOnly Property ZeroText As String
+        Friend ReadOnly Property NullText As String
 
         Public Sub New(ByVal pattern As String)
             Me.New(pattern, "", "", "-", "", "", "")
@@ -202,12 +198,12 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
         Public Sub New(ByVal pattern As String, ByVal positivePrefix As String, ByVal positiveSuffix As String, _
                        ByVal negativePrefix As String, ByVal negativeSuffix As String, ByVal zeroText As String, ByVal nullText As String)
             m_strPattern = If(String.IsNullOrEmpty(pattern), "0.##########", pattern)
-            m_strPositivePrefix = If(positivePrefix, "")
-            m_strPositiveSuffix = If(positiveSuffix, "")
-            m_strNegativePrefix = If(negativePrefix, "")
-            m_strNegativeSuffix = If(negativeSuffix, "")
-            m_strZero = If(zeroText, "")
-            m_strNull = If(nullText, "")
+            Me.PositivePrefix = If(positivePrefix, "")
+            Me.PositiveSuffix = If(positiveSuffix, "")
+            Me.NegativePrefix = If(negativePrefix, "")
+            Me.NegativeSuffix = If(negativeSuffix, "")
+            Me.ZeroText = If(zeroText, "")
+            Me.NullText = If(nullText, "")
         End Sub
 
         Public ReadOnly Property Pattern() As String
@@ -235,31 +231,31 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
         End Property
 
         Friend Function Write(ByVal value As Object) As String
-            If CellEditor.IsEmpty(value) Then Return m_strNull
+            If CellEditor.IsEmpty(value) Then Return NullText
             Dim decValue As Decimal
             If Not NumberEditor.TryToDecimal(value, decValue) Then Return Convert.ToString(value, CultureInfo.CurrentCulture)
-            If decValue = 0D AndAlso m_strZero <> "" Then Return m_strZero
+            If decValue = 0D AndAlso ZeroText <> "" Then Return ZeroText
             Dim strDigits As String = Math.Abs(decValue).ToString(m_strPattern, CultureInfo.CurrentCulture)
-            If decValue < 0D Then Return m_strNegativePrefix & strDigits & m_strNegativeSuffix
-            Return m_strPositivePrefix & strDigits & m_strPositiveSuffix
+            If decValue < 0D Then Return NegativePrefix & strDigits & NegativeSuffix
+            Return PositivePrefix & strDigits & PositiveSuffix
         End Function
 
         Friend Function Read(ByVal text As String) As Object
             Dim strText As String = If(text, "").Trim
-            If strText = "" OrElse strText = m_strNull Then Return Nothing
-            If m_strZero <> "" AndAlso strText = m_strZero Then Return 0D
+            If strText = "" OrElse strText = NullText Then Return Nothing
+            If ZeroText <> "" AndAlso strText = ZeroText Then Return 0D
             Dim blnNegative As Boolean = False
-            If m_strNegativePrefix <> "" AndAlso strText.StartsWith(m_strNegativePrefix) Then
+            If NegativePrefix <> "" AndAlso strText.StartsWith(NegativePrefix) Then
                 blnNegative = True
-                strText = strText.Substring(m_strNegativePrefix.Length)
-            ElseIf m_strPositivePrefix <> "" AndAlso strText.StartsWith(m_strPositivePrefix) Then
-                strText = strText.Substring(m_strPositivePrefix.Length)
+                strText = strText.Substring(NegativePrefix.Length)
+            ElseIf PositivePrefix <> "" AndAlso strText.StartsWith(PositivePrefix) Then
+                strText = strText.Substring(PositivePrefix.Length)
             End If
-            If m_strNegativeSuffix <> "" AndAlso strText.EndsWith(m_strNegativeSuffix) Then
+            If NegativeSuffix <> "" AndAlso strText.EndsWith(NegativeSuffix) Then
                 blnNegative = True
-                strText = strText.Substring(0, strText.Length - m_strNegativeSuffix.Length)
-            ElseIf m_strPositiveSuffix <> "" AndAlso strText.EndsWith(m_strPositiveSuffix) Then
-                strText = strText.Substring(0, strText.Length - m_strPositiveSuffix.Length)
+                strText = strText.Substring(0, strText.Length - NegativeSuffix.Length)
+            ElseIf PositiveSuffix <> "" AndAlso strText.EndsWith(PositiveSuffix) Then
+                strText = strText.Substring(0, strText.Length - PositiveSuffix.Length)
             End If
             strText = strText.Replace(",", "").Trim
             If strText.StartsWith("-") Then
@@ -275,7 +271,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' <summary>A number between MinValue and MaxValue, written and read through Format and shown through DisplayFormat.</summary>
     Public Class NumberEditor
         Inherits CellEditor
-
         Private m_objFormat As New NumberFormat("#,##0")
         Private m_objDisplayFormat As New NumberFormat("#,##0")
 
@@ -460,7 +455,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' </summary>
     Public Class MaskEditor
         Inherits CellEditor
-
         Private m_objFormat As New MaskFormat("", "")
 
         Public Property Format() As MaskFormat
@@ -570,7 +564,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
 
     Public Class DateDisplayFormat
         Inherits DateFormat
-
         Public Sub New(ByVal pattern As String)
             MyBase.New(pattern)
         End Sub
@@ -585,7 +578,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' <summary>A date: written and read with Format ("yyyy/MM/dd"), shown with DisplayFormat.</summary>
     Public Class DateEditor
         Inherits CellEditor
-
         Private m_objFormat As New DateFormat("yyyy/MM/dd")
         Private m_objDisplayFormat As New DateDisplayFormat("yyyy/MM/dd")
 
@@ -696,7 +688,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
     ''' </summary>
     Public Class SuperiorComboEditor
         Inherits CellEditor
-
         Private ReadOnly m_colItems As New ComboItemCollection
 
         Public ReadOnly Property Items() As ComboItemCollection
@@ -706,7 +697,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
         End Property
 
         Public Property Editable As Boolean
-
         ''' <summary>Index of the first item after startIndex whose member equals text exactly; -1 when none does.</summary>
         Public Function FindStringExact(ByVal text As String, ByVal startIndex As Integer, ByVal member As TargetMember) As Integer
             Dim strText As String = If(text, "")

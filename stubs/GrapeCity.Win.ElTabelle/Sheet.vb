@@ -26,7 +26,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Private ReadOnly m_objRowHeaders As RowHeaders
         Private ReadOnly m_objShortCuts As New ShortCuts
         Friend ReadOnly m_grdView As SheetGrid
-
         Private m_objActive As New Position(0, 0)
         Private m_blnRedraw As Boolean = True
         Private m_blnLayoutDirty As Boolean
@@ -34,17 +33,13 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Private m_blnSyncing As Boolean
         Private m_intDefaultRowHeight As Integer = -1
         Private m_objDataSource As Object
-        Private m_clrDisabledFore As Color = SystemColors.GrayText
-        Private m_enmEditType As EditType = EditType.None
-        Private m_enmViewMode As ViewMode = ViewMode.Normal
+        Private m_objData As SheetData
         Private m_enmSelectionType As SelectionType = SelectionType.Range
         Private m_blnAutoExtendLastColumn As Boolean
-        Private m_blnKeepHighlighted As Boolean = True
 
         ' The edit in progress: the control laid over the cell, and where.
         Private m_ctlEdit As Control
         Private m_objEditPos As Position
-
         Public Event CellDoubleClick As ClickEventHandler
         Public Event LeaveCell As LeaveCellEventHandler
         Public Event EnteredCell As EventHandler
@@ -203,16 +198,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 Return m_objDataSource
             End Get
             Set(ByVal value As Object)
-                Dim tblData As DataTable = Nothing
-                If TypeOf value Is DataTable Then
-                    tblData = CType(value, DataTable)
-                ElseIf TypeOf value Is DataView Then
-                    tblData = CType(value, DataView).ToTable
-                ElseIf TypeOf value Is DataSet AndAlso CType(value, DataSet).Tables.Count > 0 Then
-                    tblData = CType(value, DataSet).Tables(0)
-                ElseIf value IsNot Nothing Then
-                    Throw New ArgumentException("DataSource takes a DataTable, DataView or DataSet.")
-                End If
+                If value IsNot Nothing AndAlso Not TypeOf value Is DataTable Then Throw New ArgumentException("DataSource takes a DataTable.")
+                Dim tblData As DataTable = CType(value, DataTable)
                 m_objDataSource = value
                 Dim blnRedraw As Boolean = m_blnRedraw
                 m_blnRedraw = False
@@ -240,23 +227,15 @@ Namespace Global.GrapeCity.Win.ElTabelle
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property Data() As SheetData
             Get
-                Return SheetData.FromSheet(Me)
+                Return m_objData
             End Get
             Set(ByVal value As SheetData)
+                m_objData = value
                 If value IsNot Nothing Then value.ApplyTo(Me)
             End Set
         End Property
 
-        Public Property EditType() As EditType
-            Get
-                Return m_enmEditType
-            End Get
-            Set(ByVal value As EditType)
-                m_enmEditType = value
-                If value = EditType.All Then EndEdit(True, False)
-            End Set
-        End Property
-
+        Public Property EditType As EditType = EditType.None
         ''' <summary>True while a cell is being edited.</summary>
         <Browsable(False)>
         Public ReadOnly Property EditState() As Boolean
@@ -265,15 +244,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Get
         End Property
 
-        Public Property ViewMode() As ViewMode
-            Get
-                Return m_enmViewMode
-            End Get
-            Set(ByVal value As ViewMode)
-                m_enmViewMode = value
-                If value <> ViewMode.Normal Then EndEdit(True, False)
-            End Set
-        End Property
+        Public Property ViewMode As ViewMode = ViewMode.Normal
 
         Public Property SelectionType() As SelectionType
             Get
@@ -299,10 +270,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
 
         ''' <summary>Whether an edit started without a typed key selects the whole text.</summary>
         Public Property HighlightEditText As Boolean
-
         ''' <summary>Whether Ctrl+C / Ctrl+V copy and paste cell texts.</summary>
         Public Property AllowClipboard As Boolean
-
         ''' <summary>Whether the last visible column widens to fill the sheet.</summary>
         Public Property AutoExtendLastColumn() As Boolean
             Get
@@ -315,26 +284,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>Whether the selection stays shown while the sheet does not have the focus.</summary>
-        Public Property KeepHighlighted() As Boolean
-            Get
-                Return m_blnKeepHighlighted
-            End Get
-            Set(ByVal value As Boolean)
-                m_blnKeepHighlighted = value
-                CellChanged()
-            End Set
-        End Property
-
-        Public Property DisabledForeColor() As Color
-            Get
-                Return m_clrDisabledFore
-            End Get
-            Set(ByVal value As Color)
-                m_clrDisabledFore = value
-                CellChanged()
-            End Set
-        End Property
-
+        Public Property KeepHighlighted As Boolean = True
+        Public Property DisabledForeColor As Color = SystemColors.GrayText
         ''' <summary>Back colour of cells whose column sets none.</summary>
         Friend ReadOnly Property CellBackColor() As Color
             Get
@@ -601,10 +552,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             If m_blnRedraw AndAlso m_intInitDepth = 0 Then m_grdView.Invalidate()
         End Sub
 
-        Friend Sub HeaderChanged()
-            If m_blnRedraw AndAlso m_intInitDepth = 0 Then m_grdView.Invalidate()
-        End Sub
-
         Friend Sub LayoutChanged(Optional ByVal blnNow As Boolean = False)
             If (m_blnRedraw AndAlso m_intInitDepth = 0) OrElse blnNow Then
                 SyncView()
@@ -700,10 +647,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Finally
                 m_blnSyncing = blnWasSyncing
             End Try
-            grd_Invalidate()
-        End Sub
-
-        Private Sub grd_Invalidate()
             If m_blnRedraw Then m_grdView.Invalidate()
         End Sub
 
@@ -726,13 +669,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Next
             Return False
         End Function
-
-        Friend Sub SelectRow(ByVal intRow As Integer, ByVal blnSelected As Boolean)
-            If intRow < 0 OrElse intRow >= m_grdView.RowCount Then Return
-            For Each dgc As DataGridViewCell In m_grdView.Rows(intRow).Cells
-                If dgc.Visible Then dgc.Selected = blnSelected
-            Next
-        End Sub
 
 #End Region
 
@@ -986,7 +922,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
 #Region " Editing "
 
         Private Function CanEditSheet() As Boolean
-            Return Enabled AndAlso m_enmViewMode = ViewMode.Normal AndAlso m_enmEditType <> EditType.All
+            Return Enabled AndAlso ViewMode = ViewMode.Normal AndAlso EditType <> EditType.All
         End Function
 
         Private Function CanEditCell(ByVal objPos As Position) As Boolean
@@ -1241,7 +1177,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End If
             Dim objCell As Cell = m_lstRows(intAnchorRow).Cells(intAnchorCol)
             Dim blnSelected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0 _
-                                         AndAlso (m_blnKeepHighlighted OrElse m_grdView.ContainsFocus)
+                                         AndAlso (KeepHighlighted OrElse m_grdView.ContainsFocus)
             Dim clrBack, clrFore As Color
             If blnSelected AndAlso Not (intAnchorCol = m_objActive.Column AndAlso intAnchorRow = m_objActive.Row) Then
                 clrBack = SystemColors.Highlight
@@ -1266,7 +1202,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 Dim flags As TextFormatFlags = TextFormatFlags.NoPrefix Or TextFormatFlags.EndEllipsis
                 Dim blnWrap As Boolean = strText.Contains(vbLf) OrElse (TypeOf objEditor Is TextEditor AndAlso CType(objEditor, TextEditor).MultiLine)
                 If blnWrap Then flags = flags Or TextFormatFlags.WordBreak Else flags = flags Or TextFormatFlags.SingleLine
-                Select Case objCell.AlignHorizontal
+                Select Case objCell.m_objRow.m_enmAlignHorizontal
                     Case AlignHorizontal.Center : flags = flags Or TextFormatFlags.HorizontalCenter
                     Case AlignHorizontal.Right : flags = flags Or TextFormatFlags.Right
                     Case AlignHorizontal.Left
@@ -1385,7 +1321,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
     ''' <summary>The DataGridView inside a Sheet: shows the sheet's cells and passes mouse and keys to it.</summary>
     Friend Class SheetGrid
         Inherits DataGridView
-
         Private ReadOnly m_objSheet As Sheet
         Private m_blnClickOnActive As Boolean
 

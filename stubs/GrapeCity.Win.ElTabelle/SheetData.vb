@@ -23,7 +23,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Public Property Widths As Integer() = New Integer() {}
         Public Property HiddenColumns As Integer() = New Integer() {}
         Public Property RowHeadersVisible As Boolean? = Nothing
-
         ''' <summary>Reads the text form described at the top of this file.</summary>
         Public Shared Function Parse(ByVal text As String) As SheetData
             Dim objData As New SheetData
@@ -109,7 +108,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
     ''' <summary>Turns the text of a .resx entry into a SheetData, and back.</summary>
     Public Class SheetDataConverter
         Inherits TypeConverter
-
         Public Overrides Function CanConvertFrom(ByVal context As ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
             Return sourceType Is GetType(String) OrElse MyBase.CanConvertFrom(context, sourceType)
         End Function

@@ -84,7 +84,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Public ReadOnly Property FirstRow As Integer
         Public ReadOnly Property LastColumn As Integer
         Public ReadOnly Property LastRow As Integer
-
         ''' <summary>This range made concrete on a sheet of the given size ("*:*" becomes every cell).</summary>
         Friend Function Resolve(ByVal intMaxColumns As Integer, ByVal intMaxRows As Integer) As Range
             If IsAll Then Return New Range(0, 0, intMaxColumns - 1, intMaxRows - 1)

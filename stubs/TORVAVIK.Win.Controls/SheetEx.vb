@@ -14,7 +14,6 @@ Namespace Global.TORVAVIK.Win.Controls
 
     Public Class SheetEx
         Inherits GrapeCity.Win.ElTabelle.Sheet
-
         ''' <summary>The look the designer chose for sort marks; the marks drawn are SortAscString and SortDescString.</summary>
         Public Enum SrotStrings
             DefaultString = 0
@@ -64,7 +63,6 @@ Namespace Global.TORVAVIK.Win.Controls
         End Property
 
         Public Property SrotString As SrotStrings = SrotStrings.DefaultString
-
         ''' <summary>Sorts by the clicked column when AutoSort is on, and marks its header with the order.</summary>
         Private Sub HeaderSort(ByVal sender As Object, ByVal e As ClickEventArgs)
             If Not AutoSort OrElse e.Column < 0 OrElse e.Column >= MaxColumns OrElse MaxRows < 2 Then Return
