@@ -497,36 +497,24 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
             Return sbText.Append(m_objFormat.Suffix).ToString
         End Function
 
-        ''' <summary>The characters of the input positions of a text shown with this mask (or of any text, taken in order).</summary>
+        ''' <summary>The value of a text: its characters that fit the input positions, taken in order (literals and prompts are passed over).</summary>
         Friend Overrides Function Parse(ByVal text As String) As Object
             Dim strText As String = If(text, "")
-            If m_objFormat.Slots.Count = 0 Then Return If(strText = "", Nothing, strText)
+            If Format.Slots.Count = 0 Then Return If(strText = "", Nothing, strText)
+            If Format.Prefix <> "" AndAlso strText.StartsWith(Format.Prefix) Then strText = strText.Substring(Format.Prefix.Length)
             Dim sbValue As New StringBuilder
-            Dim strBody As String = strText
-            If m_objFormat.Prefix <> "" AndAlso strBody.StartsWith(m_objFormat.Prefix) Then strBody = strBody.Substring(m_objFormat.Prefix.Length)
-            If strBody.Length = m_objFormat.Slots.Count + m_objFormat.Suffix.Length Then
-                ' A text laid out as the mask: read each input position.
-                For i As Integer = 0 To m_objFormat.Slots.Count - 1
-                    Dim strSlot As String = m_objFormat.Slots(i)
-                    If Not strSlot.StartsWith("=") AndAlso strSlot <> "C" AndAlso MaskFormat.SlotTakes(strSlot, strBody(i)) Then
-                        sbValue.Append(strBody(i))
+            Dim intNext As Integer = 0
+            For Each strSlot As String In Format.Slots
+                If strSlot.StartsWith("=") OrElse strSlot = "C" Then Continue For
+                While intNext < strText.Length
+                    Dim ch As Char = strText(intNext)
+                    intNext += 1
+                    If MaskFormat.SlotTakes(strSlot, ch) Then
+                        sbValue.Append(ch)
+                        Exit While
                     End If
-                Next
-            Else
-                ' Any other text: its characters fill the input positions in order.
-                Dim intNext As Integer = 0
-                For Each strSlot As String In m_objFormat.Slots
-                    If strSlot.StartsWith("=") OrElse strSlot = "C" Then Continue For
-                    While intNext < strText.Length
-                        Dim ch As Char = strText(intNext)
-                        intNext += 1
-                        If MaskFormat.SlotTakes(strSlot, ch) Then
-                            sbValue.Append(ch)
-                            Exit While
-                        End If
-                    End While
-                Next
-            End If
+                End While
+            Next
             Return If(sbValue.Length = 0, Nothing, sbValue.ToString)
         End Function
 
@@ -656,18 +644,11 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
         Public Property Description As String = ""
         Public Property Tag As Object
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal content As String, ByVal value As Object, ByVal description As String)
             Me.Content = If(content, "")
             Me.Value = value
             Me.Description = If(description, "")
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return Content
-        End Function
     End Class
 
     Public Class ComboItemCollection
@@ -704,10 +685,6 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
                 If MemberText(m_colItems(i), member) = strText Then Return i
             Next
             Return -1
-        End Function
-
-        Public Function FindStringExact(ByVal text As String) As Integer
-            Return FindStringExact(text, -1, TargetMember.Content)
         End Function
 
         Friend Shared Function MemberText(ByVal objItem As ComboItem, ByVal member As TargetMember) As String

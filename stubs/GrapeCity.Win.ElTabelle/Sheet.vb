@@ -584,6 +584,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     If m_lstColumns.Count < grd.ColumnCount Then grd.RowCount = 0
                     grd.ColumnCount = m_lstColumns.Count
                 End If
+                grd.RowHeadersVisible = m_objRowHeaders.Visible
+                grd.RowHeadersWidth = Math.Max(TextRenderer.MeasureText(Math.Max(m_lstRows.Count, 1).ToString, m_objRowHeaders.Font).Width + 16, 30)
                 Dim intWidths As Integer = If(m_objRowHeaders.Visible, grd.RowHeadersWidth, 0)
                 Dim intLastVisible As Integer = -1
                 For i As Integer = 0 To m_lstColumns.Count - 1
@@ -600,12 +602,10 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 For i As Integer = 0 To m_lstColumns.Count - 1
                     Dim intWidth As Integer = Math.Max(m_lstColumns(i).m_intWidth, 2)
                     If m_blnAutoExtendLastColumn AndAlso i = intLastVisible Then
-                        intWidth = Math.Max(intWidth, intWidth + grd.ClientSize.Width - intWidths - SystemInformation.VerticalScrollBarWidth - 2)
+                        intWidth = Math.Max(intWidth, intWidth + grd.ClientSize.Width - intWidths - SystemInformation.VerticalScrollBarWidth - 4)
                     End If
                     If grd.Columns(i).Width <> intWidth Then grd.Columns(i).Width = intWidth
                 Next
-                grd.RowHeadersVisible = m_objRowHeaders.Visible
-                grd.RowHeadersWidth = Math.Max(TextRenderer.MeasureText(Math.Max(m_lstRows.Count, 1).ToString, m_objRowHeaders.Font).Width + 16, 30)
                 grd.AllowUserToResizeRows = m_objRowHeaders.AllowResize
                 Dim intHeaderHeight As Integer = (m_objColumnHeaders.Font.Height + 6) * m_objColumnHeaders.MaxRows
                 If grd.ColumnHeadersHeight <> intHeaderHeight Then grd.ColumnHeadersHeight = intHeaderHeight
@@ -766,10 +766,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     MoveActive(If((keyData And Keys.Shift) = Keys.Shift, -1, 1), 0, True)
                     Return True
                 Case Keys.Escape
-                    If EditState Then
-                        EndEdit(False, True)
-                        Return True
-                    End If
+                    EndEdit(False, True)
+                    Return True
                 Case Keys.F2
                     If Not EditState Then BeginEdit(Nothing)
                     Return True
@@ -1080,7 +1078,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             ctlEdit.Dispose()
             If blnRefocus OrElse blnHadFocus Then m_grdView.Focus()
             m_grdView.Invalidate()
-            RaiseEvent LeaveEdit(Me, New LeaveEditEventArgs(objPos, Not blnCommit))
+            RaiseEvent LeaveEdit(Me, New LeaveEditEventArgs(objPos))
         End Sub
 
         Private Sub EditLeave(ByVal sender As Object, ByVal e As EventArgs)
@@ -1179,7 +1177,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Dim blnSelected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0 _
                                          AndAlso (KeepHighlighted OrElse m_grdView.ContainsFocus)
             Dim clrBack, clrFore As Color
-            If blnSelected AndAlso Not (intAnchorCol = m_objActive.Column AndAlso intAnchorRow = m_objActive.Row) Then
+            If blnSelected AndAlso (SelectionType = SelectionType.Row OrElse Not (intAnchorCol = m_objActive.Column AndAlso intAnchorRow = m_objActive.Row)) Then
                 clrBack = SystemColors.Highlight
                 clrFore = SystemColors.HighlightText
             ElseIf objCell.m_blnEnabled Then

@@ -11,7 +11,6 @@
 
 Imports System.ComponentModel
 Imports System.Globalization
-Imports System.Text
 
 Namespace Global.GrapeCity.Win.ElTabelle
 
@@ -71,59 +70,19 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Next
             If RowHeadersVisible.HasValue Then objSheet.RowHeaders.Visible = RowHeadersVisible.Value
         End Sub
-
-        ''' <summary>The layout a sheet has now.</summary>
-        Friend Shared Function FromSheet(ByVal objSheet As Sheet) As SheetData
-            Dim objData As New SheetData
-            objData.Columns = objSheet.MaxColumns
-            objData.Rows = objSheet.MaxRows
-            For intRow As Integer = 0 To objSheet.ColumnHeaders.MaxRows - 1
-                Dim strTexts(objSheet.MaxColumns - 1) As String
-                For intCol As Integer = 0 To objSheet.MaxColumns - 1
-                    strTexts(intCol) = objSheet.ColumnHeaders(intCol, intRow).Caption
-                Next
-                objData.Headers.Add(strTexts)
-            Next
-            objData.Widths = Enumerable.Range(0, objSheet.MaxColumns).Select(Function(i) objSheet.Columns(i).Width).ToArray
-            objData.HiddenColumns = Enumerable.Range(0, objSheet.MaxColumns).Where(Function(i) objSheet.Columns(i).Hidden).ToArray
-            objData.RowHeadersVisible = objSheet.RowHeaders.Visible
-            Return objData
-        End Function
-
-        ''' <summary>The text form, as Parse reads it.</summary>
-        Public Overrides Function ToString() As String
-            Dim sbText As New StringBuilder
-            If Columns >= 0 Then sbText.AppendLine("Columns=" & Columns.ToString(CultureInfo.InvariantCulture))
-            If Rows >= 0 Then sbText.AppendLine("Rows=" & Rows.ToString(CultureInfo.InvariantCulture))
-            For Each strTexts As String() In Headers
-                sbText.AppendLine("Header=" & String.Join("|", strTexts))
-            Next
-            If Widths.Length > 0 Then sbText.AppendLine("Width=" & String.Join("|", Widths))
-            If HiddenColumns.Length > 0 Then sbText.AppendLine("Hidden=" & String.Join("|", HiddenColumns))
-            If RowHeadersVisible.HasValue Then sbText.AppendLine("RowHeaders=" & RowHeadersVisible.Value.ToString)
-            Return sbText.ToString
-        End Function
     End Class
 
-    ''' <summary>Turns the text of a .resx entry into a SheetData, and back.</summary>
+    ''' <summary>Turns the text of a .resx entry into a SheetData.</summary>
     Public Class SheetDataConverter
         Inherits TypeConverter
+
         Public Overrides Function CanConvertFrom(ByVal context As ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
             Return sourceType Is GetType(String) OrElse MyBase.CanConvertFrom(context, sourceType)
-        End Function
-
-        Public Overrides Function CanConvertTo(ByVal context As ITypeDescriptorContext, ByVal destinationType As Type) As Boolean
-            Return destinationType Is GetType(String) OrElse MyBase.CanConvertTo(context, destinationType)
         End Function
 
         Public Overrides Function ConvertFrom(ByVal context As ITypeDescriptorContext, ByVal culture As CultureInfo, ByVal value As Object) As Object
             If TypeOf value Is String Then Return SheetData.Parse(CStr(value))
             Return MyBase.ConvertFrom(context, culture, value)
-        End Function
-
-        Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As CultureInfo, ByVal value As Object, ByVal destinationType As Type) As Object
-            If destinationType Is GetType(String) AndAlso TypeOf value Is SheetData Then Return value.ToString
-            Return MyBase.ConvertTo(context, culture, value, destinationType)
         End Function
     End Class
 

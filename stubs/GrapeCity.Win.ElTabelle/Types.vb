@@ -39,10 +39,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             intCol = Math.Max(intLetters - 1, 0)
             intRow = Math.Max(intDigits - 1, 0)
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return String.Format("({0},{1})", Column, Row)
-        End Function
     End Class
 
     ''' <summary>
@@ -101,11 +97,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
 
         Friend Function Offset(ByVal intCols As Integer, ByVal intRows As Integer) As Range
             Return New Range(FirstColumn + intCols, FirstRow + intRows, LastColumn + intCols, LastRow + intRows)
-        End Function
-
-        Public Overrides Function ToString() As String
-            If IsAll Then Return "*:*"
-            Return String.Format("({0},{1})-({2},{3})", FirstColumn, FirstRow, LastColumn, LastRow)
         End Function
     End Class
 
@@ -187,16 +178,14 @@ Namespace Global.GrapeCity.Win.ElTabelle
 
     Public Delegate Sub CellNotifyEventHandler(ByVal sender As Object, ByVal e As CellNotifyEventArgs)
 
-    ''' <summary>Editing of the cell at Position has ended (stored or cancelled).</summary>
+    ''' <summary>Editing of the cell at Position has ended.</summary>
     Public Class LeaveEditEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal position As Position, ByVal cancelled As Boolean)
+        Public Sub New(ByVal position As Position)
             Me.Position = position
-            Me.Cancelled = cancelled
         End Sub
 
         Public ReadOnly Property Position As Position
-        Public ReadOnly Property Cancelled As Boolean
     End Class
 
     Public Delegate Sub LeaveEditEventHandler(ByVal sender As Object, ByVal e As LeaveEditEventArgs)
