@@ -25,7 +25,8 @@ Public Class frmBase
     ''' <summary>
     ''' A code field whose Tag names a CODE_DIGIT member takes that length. Tag "0"/"3" takes the
     ''' function colours, "2" and "4" to "9" the group colours and "1" (the search buttons) the
-    ''' function colour as its text, as the samples of frmSYS901 show them.
+    ''' function colour as its text on the parent's back colour, as G_fncButtonFocus and the
+    ''' samples of frmSYS901 show them.
     ''' </summary>
     Private Sub frmBase_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -75,6 +76,7 @@ Public Class frmBase
                     ctl.BackColor = G_stcUserInfo.objGroupColor
                     ctl.ForeColor = G_stcUserInfo.objGroupFColor
                 Case "1"
+                    ctl.BackColor = objArgs.BackColor
                     ctl.ForeColor = G_stcUserInfo.objFuncColor
             End Select
             If TypeOf ctl Is Button AndAlso CStr(ctl.Tag) <> "" Then

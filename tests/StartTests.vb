@@ -76,6 +76,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ReLogin_ClosesEveryWindowAndShowsLoginAgain()
+        G_objDbClient.ExecuteNonQuery("UPDATE BMT001 SET PSWD = 'pw1' WHERE USER_CD = '999'")
+        Dim intLogins As Integer = 0
+        Dialogs(GetType(frmSYS002)) = Sub(f)
+                                           intLogins += 1
+                                           DirectCast(f, frmSYS002).iedPswd.Text = "pw1"
+                                           DirectCast(f, frmSYS002).btnOk.PerformClick()
+                                       End Sub
+        Dim main As New frmREG010
+        main.Show()
+        PumpUntil(Function() main.MdiChildren.Length > 0)
+        main.mnuMST001.PerformClick()
+        main.mnuReLogin.PerformClick()
+        PumpUntil(Function() intLogins = 2 AndAlso main.MdiChildren.Length = 1)
+
+        Assert.Contains(G_MSG_CD_Q1001, Messages)
+        Assert.Equal(2, intLogins)
+        Assert.IsType(Of frmREG011)(Assert.Single(main.MdiChildren))
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub Menu_OpensEachScreenAsChild()
         G_fncGetUserInfo("999")
         Dim main As New frmREG010
