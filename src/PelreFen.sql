@@ -94,12 +94,13 @@ INSERT INTO SAT001 (KIND_CD, CODE, KIND_NM, VALUE1, OUT_ORDER) VALUES
  ('DEC_DT', '25', '決算日', '25日', 5),
  ('DEC_DT', '31', '決算日', '末日', 6);
 
--- 項目名称: VALUE1 = item in SYS901, VALUE2 = caption, VALUE3 = LabelEx name on the screens and the estimate header.
+-- 項目名称: VALUE1 = standard caption (SYS901 "標準に戻す" copies it to VALUE2), VALUE2 = caption shown,
+-- VALUE3 = LabelEx name on the screens and the estimate header.
 INSERT INTO SAT001 (KIND_CD, CODE, KIND_NM, VALUE1, VALUE2, VALUE3, OUT_ORDER) VALUES
  ('SYSTEM_PROPERTY', '01', '項目名称', '商品名', '商品名', 'lblBrandNm', 1),
  ('SYSTEM_PROPERTY', '02', '項目名称', '納期', '納期', 'lblParReserveDt1Name', 2),
  ('SYSTEM_PROPERTY', '03', '項目名称', '納入場所', '納入場所', 'lblDeliveryPlace', 3),
- ('SYSTEM_PROPERTY', '04', '項目名称', '支払条件', '支払条件内容', 'lblCondMemo', 4);
+ ('SYSTEM_PROPERTY', '04', '項目名称', '支払条件内容', '支払条件内容', 'lblCondMemo', 4);
 
 -- 区分
 INSERT INTO SAT004 (KIND_CD, FLG_ID, KIND_NM, VALUE1, OUT_ORDER) VALUES

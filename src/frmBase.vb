@@ -42,6 +42,14 @@ Public Class frmBase
     Protected Overridable Sub TextChanged_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         F_UpdateFlg = True
     End Sub
+
+    ''' <summary>
+    ''' Closing validates the active control alone, as Windows does (Mono's close validates every
+    ''' child, hidden ones included).
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return Me.Validate(True)
+    End Function
 #End Region
 
 #Region "ユーザー定義関数"

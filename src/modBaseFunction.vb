@@ -178,7 +178,8 @@ Partial Public Module modBaseFunction
                         CType(stsControl, TORVAVIK.Win.Controls.ComboEx).SelectedIndex = -1
                         stsControl.Text = ""
                     Case TypeOf stsControl Is TORVAVIK.Win.Controls.NumberEx
-                        CType(stsControl, TORVAVIK.Win.Controls.NumberEx).Value = Nothing
+                        ' Zero, since the callers sum and compare the cleared values.
+                        CType(stsControl, TORVAVIK.Win.Controls.NumberEx).Value = 0
                     Case TypeOf stsControl Is TORVAVIK.Win.Controls.DateEx
                         CType(stsControl, TORVAVIK.Win.Controls.DateEx).Value = Nothing
                     Case TypeOf stsControl Is TORVAVIK.Win.Controls.MaskEx

@@ -17,6 +17,7 @@ Public Module TestSupport
     Public ReadOnly Dialogs As New Dictionary(Of Type, Action(Of Form))
 
     Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Unexpected As New Dictionary(Of Form, Date)
     Private Watcher As Timer
 
     Public Sub NewDatabase()
@@ -34,7 +35,7 @@ Public Module TestSupport
         End Using
         G_objDbClient = New TORVAVIK.OleDb.OleDbClient(F_DB_DATASOURCE, F_DB_PASSWORD)
         G_stcUserInfo.Clear()
-        Messages.Clear() : Answers.Clear() : Dialogs.Clear() : Handled.Clear()
+        Messages.Clear() : Answers.Clear() : Dialogs.Clear() : Handled.Clear() : Unexpected.Clear()
         If Watcher Is Nothing Then
             Watcher = New Timer With {.Interval = 30}
             AddHandler Watcher.Tick, AddressOf Watch
@@ -83,6 +84,14 @@ Public Module TestSupport
                 Handled.Add(frm)
                 Dim act As Action(Of Form) = Dialogs(frm.GetType())
                 frm.BeginInvoke(New Action(Sub() act(frm)))
+            ElseIf frm.Modal Then
+                ' A dialog no test expects is closed after a while, so a run never hangs on it.
+                If Not Unexpected.ContainsKey(frm) Then Unexpected(frm) = Now
+                If Now > Unexpected(frm).AddSeconds(3) Then
+                    Handled.Add(frm)
+                    Messages.Add("unexpected dialog " & frm.GetType().Name)
+                    frm.BeginInvoke(New Action(Sub() frm.Close()))
+                End If
             End If
         Next
     End Sub

@@ -67,6 +67,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
 
         Public Property Value() As Object
             Get
+                ' In an editable list a text that is none of its entries is the value itself.
+                If m_objValue Is Nothing AndAlso m_strFreeText IsNot Nothing Then Return m_strFreeText
                 Return m_objValue
             End Get
             Set(ByVal value As Object)
@@ -80,6 +82,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Dim objEditor As CellEditor = Editor
             m_objValue = If(objEditor Is Nothing, value, objEditor.Normalize(value))
             m_strFreeText = Nothing
+            Dim objCombo As SuperiorComboEditor = TryCast(objEditor, SuperiorComboEditor)
+            If m_objValue Is Nothing AndAlso objCombo IsNot Nothing AndAlso objCombo.Editable AndAlso TypeOf value Is String AndAlso CStr(value) <> "" Then m_strFreeText = CStr(value)
         End Sub
 
         Public Property Text() As String

@@ -628,11 +628,11 @@ Namespace Global.GrapeCity.Win.ElTabelle.Editors
 
 #Region " Combo "
 
-    ''' <summary>Which member of a combo item a search or a read uses.</summary>
+    ''' <summary>Which member of a combo item a search or a read uses (the callers pass 0 for the shown text, 2 for the value).</summary>
     Public Enum TargetMember
-        Value = 0
+        Text = 0
         Tag = 1
-        Text = 2
+        Value = 2
         Description = 3
         Content = 4
     End Enum

@@ -641,6 +641,9 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     If dgcCurrent Is Nothing OrElse dgcCurrent.ColumnIndex <> m_objActive.Column OrElse dgcCurrent.RowIndex <> m_objActive.Row Then
                         grd.CurrentCell = grd.Rows(m_objActive.Row).Cells(m_objActive.Column)
                     End If
+                ElseIf grd.CurrentCell IsNot Nothing Then
+                    ' A hidden active cell can't be shown: the cell the view shows as current is the active one.
+                    m_objActive = New Position(grd.CurrentCell.ColumnIndex, grd.CurrentCell.RowIndex)
                 End If
             Catch ex As InvalidOperationException
                 ' The DataGridView refuses to move while it is moving (re-entered from its own event); the sheet keeps ActivePosition.

@@ -23,9 +23,11 @@ Namespace Global.TORVAVIK.Common.Utility
             Return CLng(ToDecimal(value))
         End Function
 
-        ''' <summary>A Byte from any value; Nothing, DBNull, "" and text that is no number give 0.</summary>
+        ''' <summary>A Byte from any value; Nothing, DBNull, "", text that is no number and numbers outside 0-255 (the -1 of a blank list entry) give 0.</summary>
         Public Function ToByte(ByVal value As Object) As Byte
-            Return CByte(ToDecimal(value))
+            Dim decValue As Decimal = ToDecimal(value)
+            If decValue < Byte.MinValue OrElse decValue > Byte.MaxValue Then Return 0
+            Return CByte(decValue)
         End Function
 
         ''' <summary>A Double from any value; Nothing, DBNull, "" and text that is no number give 0.</summary>
