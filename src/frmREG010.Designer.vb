@@ -97,6 +97,7 @@ Partial Class frmREG010
         Me.MainMenuStrip = Me.mnuMain
         Me.Name = "frmREG010"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         Me.mnuMain.ResumeLayout(False)
         Me.mnuMain.PerformLayout()
         Me.stsMain.ResumeLayout(False)
