@@ -80,10 +80,10 @@ Public Class frmMST002
 
             '初期化
             Me.P_fncClear(MASTER_MODE.REFERENCE, True)
-            ' If the table is empty, the form opens directly in edit mode. blnDisp is False, so
-            ' the sheet is not queried a second time.
+            ' If the table is empty, the form opens directly in edit mode, shown again so that
+            ' edit mode's empty rows are there to type into.
             If Me.eshList.MaxRows = 0 Then
-                Me.P_fncClear(MASTER_MODE.INSERT, False)
+                Me.P_fncClear(MASTER_MODE.INSERT, True)
             End If
         Catch ex As Exception
             MsgBox(Me.Text + "でエラーが発生しました。" + vbCrLf + "内容：" + ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)

@@ -484,7 +484,13 @@ Partial Public Module modBaseFunction
 
             If System.IO.File.Exists(strOutString) Then
                 ' Opens the saved file with the application Windows associates with .xls.
-                System.Diagnostics.Process.Start(strOutString)
+                Try
+                    System.Diagnostics.Process.Start(strOutString)
+                Catch exOpen As System.ComponentModel.Win32Exception
+                    ' Mono on Linux opens no document itself: the desktop's opener (xdg-open) gets
+                    ' the file where there is one; without it the file just stays saved.
+                    If System.IO.File.Exists("/usr/bin/xdg-open") Then System.Diagnostics.Process.Start("/usr/bin/xdg-open", Chr(34) & strOutString & Chr(34))
+                End Try
             Else
                 G_fncMsgBox("Excel出力に失敗しました。" & strOutString & "が存在しません。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
             End If
