@@ -86,6 +86,7 @@ Public Class EstimateTests
                                         End Sub
         Dialogs(GetType(frmSRC011)) = search
         Dialogs(GetType(frmSRC012)) = search
+        If mnu Is Nothing Then Return Nothing
         mnu.PerformClick()
         Return DirectCast(Main.ActiveMdiChild, frmREG011)
     End Function
@@ -151,6 +152,32 @@ Public Class EstimateTests
         Assert.Equal("1,1,3,2", Scalar("SELECT (SELECT COUNT(*) FROM BDT011) || ',' || (SELECT COUNT(*) FROM BDT012) || ',' || (SELECT COUNT(*) FROM BDT013) || ',' || (SELECT COUNT(*) FROM BDT014)"))
         Open(Main.mnuEstDelete, 0).btnReg.PerformClick()
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM BDT011"))
+    End Sub
+
+    <Fact>
+    Public Sub CopyLines_FromAnotherEstimate_AddsThePickedLines()
+        NewEstimate()
+        Messages.Clear()
+        Main.mnuEstInsert.PerformClick()
+        Dim reg = DirectCast(Main.ActiveMdiChild, frmREG011)
+        reg.btnTabDetail.PerformClick()
+        Dim intListed As Integer
+        Open(Nothing, 0)
+        Dialogs(GetType(frmINP007)) = Sub(f)
+                                          Dim inp7 = DirectCast(f, frmINP007)
+                                          inp7.btnEst.PerformClick()
+                                          intListed = inp7.eshDetail.MaxRows
+                                          Dim grd = inp7.eshDetail.Controls.OfType(Of DataGridView)().First()
+                                          grd.CurrentCell = grd(grd.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Visible).Index, 2)
+                                          inp7.btnImport.PerformClick()
+                                          inp7.btnBack.PerformClick()
+                                      End Sub
+        reg.btnDetailSelAdd.PerformClick()
+
+        Assert.Equal(6, intListed)
+        Assert.Equal(2, reg.eshDetail.MaxRows)
+        Assert.Equal("A00001", reg.eshDetail.G_fncGetDetail(0).strItemsCd)
+        Assert.Empty(Errors())
     End Sub
 
     <Fact>
