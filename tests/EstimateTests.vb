@@ -181,6 +181,28 @@ Public Class EstimateTests
     End Sub
 
     <Fact>
+    Public Sub Header_CustomerPicked_FormalNamesEditedForOneOffCustomer()
+        G_objDbClient.ExecuteNonQuery("INSERT INTO BMT003 (CUST_CD, DEL_FLG, CUST_NM, FORMAL_NM1, SALES_USER_CD, PRICE_RANK_CD, TAX_FLG, TAX_UNIT, TAX_ROUND, UNSETTLE_FLG, OUTTYP_FLG, OUT_ORDER) VALUES ('0002', 0, '諸口', '諸口', '999', '01', 0, 0, 5, 1, 0, 2)")
+        Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
+        Dialogs(GetType(frmLST000)) = Sub(f)
+                                          Dim lst = DirectCast(f, frmLST000)
+                                          lst.eshList.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, 1)
+                                          lst.btnOk.PerformClick()
+                                      End Sub
+        reg.btnCustCd.PerformClick()
+        Assert.Equal({"0002", "諸口"}, {reg.iedCustCd.Text, reg.lblCustNm.Text})
+        Dialogs(GetType(frmINP002)) = Sub(f)
+                                          Dim inp2 = DirectCast(f, frmINP002)
+                                          inp2.iedFormalNm1.Text = "田中工務店"
+                                          inp2.btnOk.PerformClick()
+                                      End Sub
+        reg.btnFormalNm.PerformClick()
+
+        Assert.Equal("田中工務店", reg.iedFormalNm1.Text)
+        Assert.Empty(Errors())
+    End Sub
+
+    <Fact>
     Public Sub Register_ChecksCustomerLinesAndDates()
         Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
         reg.btnReg.PerformClick()
