@@ -203,6 +203,29 @@ Public Class EstimateTests
     End Sub
 
     <Fact>
+    Public Sub Lines_CopyDeleteRepriceAndClear_KeepTotals()
+        Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
+        Type(reg.iedCustCd, "0001", reg.iedBrandNm)
+        reg.btnTabDetail.PerformClick()
+        AddLines(reg, {}, {"A00001", 10, 0}, {"A00002", 2, 0})
+        reg.eshDetail.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, 0)
+        reg.btnDetailCopyAdd.PerformClick()
+        Assert.Equal({6, 3400}, {reg.eshDetail.MaxRows, CInt(reg.lblPriceSum.ToLong)})
+
+        reg.eshDetail.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, 2)
+        reg.btnDetailDel.PerformClick()
+        Assert.Equal({4, 2200}, {reg.eshDetail.MaxRows, CInt(reg.lblPriceSum.ToLong)})
+
+        G_objDbClient.ExecuteNonQuery("UPDATE BMT024 SET PRICE1 = 150 WHERE ITEMS_CD = 'A00001'")
+        reg.btnReplacePrice.PerformClick()
+        Assert.Equal(2500, CInt(reg.lblPriceSum.ToLong))
+
+        reg.btnDetailClear.PerformClick()
+        Assert.Equal({0, 0}, {reg.eshDetail.MaxRows, CInt(reg.lblPriceSum.ToLong)})
+        Assert.Empty(Errors())
+    End Sub
+
+    <Fact>
     Public Sub Register_ChecksCustomerLinesAndDates()
         Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
         reg.btnReg.PerformClick()
