@@ -23,10 +23,10 @@ Public Class frmBase
 
 #Region "イベント"
     ''' <summary>
-    ''' A code field whose Tag names a CODE_DIGIT member takes that length. Tag "0"/"3" takes the
-    ''' function colours, "2" and "4" to "9" the group colours and "1" (the search buttons) the
-    ''' function colour as its text on the parent's back colour, as G_fncButtonFocus and the
-    ''' samples of frmSYS901 show them.
+    ''' A code or number field whose Tag names a CODE_DIGIT or NUMBER_DIGIT member takes that
+    ''' length. Tag "0"/"3" takes the function colours, "2" and "4" to "9" the group colours and
+    ''' "1" (the search buttons) the function colour as its text on the parent's back colour, as
+    ''' G_fncButtonFocus and the samples of frmSYS901 show them.
     ''' </summary>
     Private Sub frmBase_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -91,9 +91,11 @@ Public Class frmBase
                 CType(ctl, Button).FlatAppearance.BorderColor = If(CStr(ctl.Tag) = "1", ctl.ForeColor, ctl.BackColor)
                 CType(ctl, Button).FlatAppearance.MouseOverBackColor = G_stcUserInfo.objReverceColor
             End If
-            If TypeOf ctl Is EditEx AndAlso [Enum].IsDefined(GetType(CODE_DIGIT), ctl.Tag & "") Then
-                CType(ctl, EditEx).MaxLength = CInt([Enum].Parse(GetType(CODE_DIGIT), CStr(ctl.Tag)))
-            End If
+            For Each typDigit As Type In {GetType(CODE_DIGIT), GetType(NUMBER_DIGIT)}
+                If TypeOf ctl Is EditEx AndAlso [Enum].IsDefined(typDigit, ctl.Tag & "") Then
+                    CType(ctl, EditEx).MaxLength = CInt([Enum].Parse(typDigit, CStr(ctl.Tag)))
+                End If
+            Next
             If ctl.HasChildren Then P_fncSetControl(ctl)
         Next
     End Sub

@@ -186,6 +186,9 @@ Partial Public Module modBaseFunction
                         CType(stsControl, TORVAVIK.Win.Controls.MaskEx).Value = ""
                     Case TypeOf stsControl Is TORVAVIK.Win.Controls.CheckBoxEx
                         CType(stsControl, TORVAVIK.Win.Controls.CheckBoxEx).Checked = False
+                    Case TypeOf stsControl Is Label AndAlso [Enum].IsDefined(GetType(CODE_DIGIT), stsControl.Tag & "")
+                        ' The name shown for a code: captions keep their text.
+                        stsControl.Text = ""
                     Case stsControl.HasChildren
                         Call G_fncClearControl(stsControl)
                 End Select

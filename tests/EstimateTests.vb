@@ -130,6 +130,21 @@ Public Class EstimateTests
     End Sub
 
     <Fact>
+    Public Sub Reference_TypedNumberPaddedToItsDigitsAndFound_ClearEmptiesNames()
+        NewEstimate().Close()
+        Dim reg = Open(Main.mnuEstReference, 99)
+        Assert.Equal("", reg.lblCustNm.Text)
+        Type(reg.iedEstNo1, Date.Today.ToString("yy") & "00001", reg.iedEstNo2)
+        Type(reg.iedEstNo2, "1", reg.btnDisp)
+        reg.btnDisp.PerformClick()
+
+        Assert.Equal({"0001", "山田商事", "999"}, {reg.iedEstNo2.Text, reg.lblCustNm.Text, reg.iedStaffCd.Text})
+        Assert.NotEqual("", reg.lblStaffNm.Text)
+        reg.btnClear.PerformClick()
+        Assert.Equal({"", "", "", "得意先担当者"}, {reg.iedCustCd.Text, reg.lblCustNm.Text, reg.lblStaffNm.Text, reg.lblCustCharge.Text})
+    End Sub
+
+    <Fact>
     Public Sub VersionUp_AddsNextBranch_DeleteRemovesOnlyIt()
         NewEstimate()
         Messages.Clear()

@@ -130,6 +130,17 @@ Public Class ItemMasterTests
         Assert.Empty(Errors())
     End Sub
 
+    <Fact>
+    Public Sub Company_OnlyRoundingChanged_CloseAsksFirst()
+        Dim mst011 = Open(Of frmMST011)(main.mnuMST011)
+        mst011.icoTaxRound.SelectedIndex = mst011.icoTaxRound.SelectedIndex + 1
+        Answers.Enqueue(DialogResult.No)
+        mst011.Close()
+
+        Assert.Equal({"保存されていません。よろしいですか？"}, Messages)
+        Assert.False(mst011.IsDisposed)
+    End Sub
+
     ''' <summary>Codes "001" 色 with 赤 and 青, typed in on the code master and saved.</summary>
     Private Function TypeCodes() As frmMST023
         Dim mst023 = Open(Of frmMST023)(main.mnuMST023)

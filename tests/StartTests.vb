@@ -41,6 +41,7 @@ Public Class StartTests
         Assert.Equal("999", G_stcUserInfo.strUserCd)
         Dim reg011 = DirectCast(Assert.Single(main.MdiChildren), frmREG011)
         Assert.Equal(frmREG011.MODE.INSERT, reg011.F_Mode)
+        Assert.False(main.mnuEstKindIns.Enabled)
         Assert.Empty(Errors())
         main.Close()
     End Sub

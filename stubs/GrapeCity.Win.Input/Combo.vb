@@ -232,6 +232,8 @@ Namespace Global.GrapeCity.Win.Input
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             If m_blnRebuilding Then Return
             MyBase.OnSelectedIndexChanged(e)
+            ' A drop-down list's text is its selection: Windows raises TextChanged with it, Mono does not.
+            If DropDownStyle = ComboBoxStyle.DropDownList Then OnTextChanged(e)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
