@@ -79,6 +79,7 @@ Partial Class frmREG010
         'txtSearch
         '
         Me.txtSearch.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.txtSearch.TextBox.MinimumSize = New System.Drawing.Size(160, 0) ' Mono sizes the box by its empty text's width, 0
         Me.txtSearch.Name = "txtSearch"
         Me.txtSearch.Size = New System.Drawing.Size(160, 23)
         '

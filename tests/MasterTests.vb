@@ -252,6 +252,8 @@ Public Class MasterTests
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT001 (USER_CD, DEL_FLG, USER_NM) VALUES ('001', 0, '山田'), ('002', 0, '佐藤')")
         OnDialog(Of frmLST000)(Sub(lst)
                                            Assert.Equal("001;002", String.Join(";", Enumerable.Range(0, lst.eshList.MaxRows).Select(Function(r) lst.eshList(0, r).Text)))
+                                           Assert.Equal("The cell takes no typing.", Assert.Throws(Of Exception)(Sub() Type(lst.eshList, 0, 0, "Beta")).Message)
+                                           Assert.Equal("001", lst.eshList(0, 0).Text)
                                            lst.iedName.Text = "佐"
                                            lst.btnDisp.PerformClick()
                                            Assert.Equal(1, lst.eshList.MaxRows)
@@ -261,6 +263,13 @@ Public Class MasterTests
         Check()
         Assert.True(rc.blnReturn)
         Assert.Equal("002|佐藤", rc.strCode & "|" & rc.strName)
+
+        OnDialog(Of frmLST000)(Sub(lst)
+                                           lst.btnOk.PerformClick()
+                                           lst.btnBack.PerformClick()
+                                       End Sub)
+        Assert.False(New frmLST000().F_fncShowDouble(MASTER_NO.DETAIL_PCD).blnReturn)
+        Assert.Empty(Errors())
 
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT023 (DETAIL_PCD, DETAIL_CODE, PCD_NM, DETAIL_CODE_NM) VALUES ('01', 'A', '色', '赤'), ('01', 'B', '色', '青')")
         Dim blnOpened As Boolean

@@ -16,10 +16,10 @@ Namespace Global.DataDynamics.ActiveReports
         Public Property Visible As Boolean = True
 
         ''' <summary>
-        ''' Draws the control at k graphics units per inch, its text scaled by fontScale. (Mono's
-        ''' graphics misplace text under inch units, so the scaling is done here.)
+        ''' Draws the control at k graphics units per inch. (Mono's graphics misplace text under
+        ''' inch units, so the scaling is done here.)
         ''' </summary>
-        Friend MustOverride Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        Friend MustOverride Sub Draw(ByVal g As Graphics, ByVal k As Single)
 
         ''' <summary>A copy of what the control shows now, moved by (dx, dy) onto a page.</summary>
         Friend Overridable Function Snapshot(ByVal dx As Single, ByVal dy As Single) As ARControl
@@ -49,15 +49,17 @@ Namespace Global.DataDynamics.ActiveReports
         Public Property Font As Font = New Font("IPAGothic", 9.0F, FontStyle.Regular, GraphicsUnit.Point)
         Public Property Alignment As StringAlignment = StringAlignment.Near
 
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single)
             If BackColor.A <> 0 Then
                 Using objBrush As New SolidBrush(BackColor)
                     g.FillRectangle(objBrush, Bounds(k))
                 End Using
             End If
             If String.IsNullOrEmpty(Text) Then Return
+            ' The size in graphics units: Mono sizes a point font by the screen's 96 dpi even on a
+            ' printer page laid out in points, which printed text 4/3 too large.
             Using objFormat As New StringFormat(), objBrush As New SolidBrush(ForeColor),
-                  objFont As New Font(Font.FontFamily, Font.SizeInPoints * fontScale, Font.Style, GraphicsUnit.Point)
+                  objFont As New Font(Font.FontFamily, Font.SizeInPoints / 72.0F * k, Font.Style, GraphicsUnit.World)
                 objFormat.Alignment = Alignment
                 objFormat.LineAlignment = StringAlignment.Center
                 ' A small inset keeps the text off the rules drawn on the box edges.
@@ -113,7 +115,7 @@ Namespace Global.DataDynamics.ActiveReports
         Public Property LineColor As Color = Color.Black
 
         ''' <summary>Runs from (Left, Top) to (Left + Width, Top + Height).</summary>
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single)
             Using objPen As Pen = NewPen(LineColor, LineWeight, k)
                 g.DrawLine(objPen, Left * k, Top * k, (Left + Width) * k, (Top + Height) * k)
             End Using
@@ -128,7 +130,7 @@ Namespace Global.DataDynamics.ActiveReports
         Public Property LineColor As Color = Color.Black
         Public Property BackColor As Color = Color.Transparent
 
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single)
             Dim rect As RectangleF = Bounds(k)
             If BackColor.A <> 0 Then
                 Using objBrush As New SolidBrush(BackColor)
@@ -147,7 +149,7 @@ Namespace Global.DataDynamics.ActiveReports
 
         Public Property Image As Image
 
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single)
             If Image Is Nothing OrElse Image.Width = 0 OrElse Image.Height = 0 Then Return
             Dim rect As RectangleF = Bounds(k)
             Dim sngScale As Single = Math.Min(rect.Width / Image.Width, rect.Height / Image.Height)

@@ -16,10 +16,10 @@ Namespace Global.DataDynamics.ActiveReports.Document
             Me.Height = height
         End Sub
 
-        ''' <summary>Draws the page from the paper's corner at k graphics units per inch, text scaled by fontScale.</summary>
-        Friend Sub Draw(ByVal g As Graphics, ByVal k As Single, ByVal fontScale As Single)
+        ''' <summary>Draws the page from the paper's corner at k graphics units per inch.</summary>
+        Friend Sub Draw(ByVal g As Graphics, ByVal k As Single)
             For Each objItem As ARControl In Items
-                objItem.Draw(g, k, fontScale)
+                objItem.Draw(g, k)
             Next
         End Sub
     End Class
@@ -72,7 +72,7 @@ Namespace Global.DataDynamics.ActiveReports.Document
                         ' In points; the graphics start at the printable area, the pages at the paper's corner.
                         e.Graphics.PageUnit = GraphicsUnit.Point
                         e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX * 0.72F, -e.PageSettings.HardMarginY * 0.72F)
-                        Pages(intIndex).Draw(e.Graphics, 72.0F, 1.0F)
+                        Pages(intIndex).Draw(e.Graphics, 72.0F)
                         intIndex += 1
                         e.HasMorePages = intIndex < Pages.Count
                     End Sub

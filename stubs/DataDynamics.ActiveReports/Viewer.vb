@@ -197,7 +197,7 @@ Namespace Global.DataDynamics.ActiveReports.Viewer
                 MyBase.OnPaint(e)
                 If Page Is Nothing Then Return
                 e.Graphics.PageUnit = GraphicsUnit.Pixel
-                Page.Draw(e.Graphics, e.Graphics.DpiX * Zoom, Zoom)
+                Page.Draw(e.Graphics, e.Graphics.DpiX * Zoom)
             End Sub
         End Class
     End Class

@@ -83,9 +83,13 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End Get
         End Property
 
-        ''' <summary>The active cell. Setting it moves the cursor without raising LeaveCell/EnteredCell.</summary>
+        ''' <summary>
+        ''' The active cell, row -1 while the sheet has no rows. Setting it moves the cursor without
+        ''' raising LeaveCell/EnteredCell.
+        ''' </summary>
         Public Property ActivePosition() As Position
             Get
+                If m_lstRows.Count = 0 Then Return New Position(m_objActive.Column, -1)
                 Return m_objActive
             End Get
             Set(ByVal value As Position)

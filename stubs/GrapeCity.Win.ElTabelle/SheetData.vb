@@ -8,6 +8,7 @@
 '   Width=80|200|200          column widths in pixels
 '   Hidden=2                  indexes of hidden columns
 '   RowHeaders=False          whether the row numbers show
+'   ViewMode=Display          the sheet's view mode (a list that takes no typing)
 
 Imports System.ComponentModel
 Imports System.Globalization
@@ -22,6 +23,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Public Property Widths As Integer() = New Integer() {}
         Public Property HiddenColumns As Integer() = New Integer() {}
         Public Property RowHeadersVisible As Boolean? = Nothing
+        Public Property ViewMode As ViewMode? = Nothing
         ''' <summary>Reads the text form described at the top of this file.</summary>
         Public Shared Function Parse(ByVal text As String) As SheetData
             Dim objData As New SheetData
@@ -37,6 +39,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     Case "width" : objData.Widths = ToNumbers(strValue)
                     Case "hidden" : objData.HiddenColumns = ToNumbers(strValue)
                     Case "rowheaders" : objData.RowHeadersVisible = Boolean.Parse(strValue.Trim)
+                    Case "viewmode" : objData.ViewMode = CType([Enum].Parse(GetType(ViewMode), strValue.Trim), ViewMode)
                     Case Else : Throw New FormatException("Unknown sheet layout setting: " & strKey)
                 End Select
             Next
@@ -48,7 +51,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                            .Select(Function(s) Integer.Parse(s.Trim, CultureInfo.InvariantCulture)).ToArray
         End Function
 
-        ''' <summary>Lays the sheet out: its size, header rows and texts, widths, hidden columns.</summary>
+        ''' <summary>Lays the sheet out: its size, header rows and texts, widths, hidden columns, view mode.</summary>
         Friend Sub ApplyTo(ByVal objSheet As Sheet)
             Dim intColumns As Integer = Columns
             If intColumns < 0 Then
@@ -69,6 +72,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 If intCol >= 0 AndAlso intCol < intColumns Then objSheet.Columns(intCol).Hidden = True
             Next
             If RowHeadersVisible.HasValue Then objSheet.RowHeaders.Visible = RowHeadersVisible.Value
+            If ViewMode.HasValue Then objSheet.ViewMode = ViewMode.Value
         End Sub
     End Class
 
