@@ -132,6 +132,8 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub Company_OnlyRoundingChanged_CloseAsksFirst()
+        Open(Of frmMST011)(main.mnuMST011).Close()
+        Assert.Empty(Messages)
         Dim mst011 = Open(Of frmMST011)(main.mnuMST011)
         mst011.icoTaxRound.SelectedIndex = mst011.icoTaxRound.SelectedIndex + 1
         Answers.Enqueue(DialogResult.No)
