@@ -141,6 +141,7 @@ Public Class ItemMasterTests
 
         Assert.Equal({"保存されていません。よろしいですか？"}, Messages)
         Assert.False(mst011.IsDisposed)
+        mst011.Close()
     End Sub
 
     ''' <summary>Codes "001" 色 with 赤 and 青, typed in on the code master and saved.</summary>
