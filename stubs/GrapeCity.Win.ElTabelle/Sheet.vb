@@ -1237,6 +1237,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 End Using
             End If
             g.Clip = rgnOld
+            rgnOld.Dispose() ' here, not on the finalizer thread
         End Sub
 
         Private Shared Sub DrawBorder(ByVal g As Graphics, ByVal objLine As BorderLine, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
@@ -1305,6 +1306,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 End If
             Next
             g.Clip = rgnOld
+            rgnOld.Dispose() ' here, not on the finalizer thread
         End Sub
 
         Private Sub PaintRowHeader(ByVal e As DataGridViewCellPaintingEventArgs)
