@@ -38,19 +38,23 @@ Public Class ItemMasterTests
 
     ''' <summary>Types a text (or picks a list entry) into a cell and presses Enter.</summary>
     Private Shared Sub Type(ByVal sheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer, ByVal strText As String)
+        Dim box As Control = TypeKey(sheet, intCol, intRow, strText(0))
+        If box Is Nothing Then Return ' a list cell takes the entry at once
+        If TypeOf box Is TextBox Then box.Text = strText
+        Press(box, Keys.Enter)
+    End Sub
+
+    ''' <summary>Types one key into a cell: it starts the edit (in a list it picks the entry that starts with it); gives the edit box.</summary>
+    Private Shared Function TypeKey(ByVal sheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer, ByVal chrKey As Char) As Control
         sheet.ActivePosition = New Position(intCol, intRow)
         Dim grd = DirectCast(View(sheet), DataGridView)
         Application.DoEvents()
         If grd.GetCellDisplayRectangle(intCol, intRow, False).Width = 0 Then grd.FirstDisplayedScrollingColumnIndex = intCol ' scrolled to, as a user does
         Application.DoEvents()
         grd.Focus()
-        ' The first character starts the edit (in a list it picks the entry that starts with it).
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grd, {New KeyPressEventArgs(strText(0))})
-        Dim box As Control = grd.Controls.OfType(Of Control)().LastOrDefault(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox)
-        If box Is Nothing Then Return ' a list cell takes the entry at once
-        If TypeOf box Is TextBox Then box.Text = strText
-        Press(box, Keys.Enter)
-    End Sub
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grd, {New KeyPressEventArgs(chrKey)})
+        Return grd.Controls.OfType(Of Control)().LastOrDefault(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox)
+    End Function
 
     Private Shared Sub DoubleClick(ByVal sheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer)
         Dim grd = DirectCast(View(sheet), DataGridView)
@@ -142,6 +146,21 @@ Public Class ItemMasterTests
         Assert.Equal({"保存されていません。よろしいですか？"}, Messages)
         Assert.False(mst011.IsDisposed)
         mst011.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ItemUnit_TypedFreeText_KeepsItsFirstKeyAndEditsAgain()
+        Dim sh = Open(Of frmMST022)(main.mnuMST022).eshList
+        Dim cbo = DirectCast(TypeKey(sh, 42, 0, "p"c), ComboBox) ' 数量単位, an editable list
+        Assert.Equal({"p", "1", "0"}, {cbo.Text, CStr(cbo.SelectionStart), CStr(cbo.SelectionLength)}) ' the next key goes after it
+        cbo.Text = "pcs"
+        Press(cbo, Keys.Enter)
+        sh.ActivePosition = New Position(42, 0)
+        Press(View(sh), Keys.F2)
+        cbo = View(sh).Controls.OfType(Of ComboBox)().Last()
+        Assert.Equal("pcs", cbo.Text)
+        Press(cbo, Keys.Escape)
+        Assert.Equal("pcs", sh(42, 0).Text)
     End Sub
 
     ''' <summary>Codes "001" 色 with 赤 and 青, typed in on the code master and saved.</summary>

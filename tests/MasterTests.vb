@@ -197,6 +197,8 @@ Public Class MasterTests
     Public Sub ComponentKinds_Renamed_SavedWithDivisionJoined()
         Dim mst111 = Open(Of frmMST111)(Main.mnuMST111)
         Assert.Equal("0|指定なし", mst111.eshList(0, 0).Text & "|" & mst111.eshList(1, 0).Text)
+        ' The code is the key that 登録 updates by: it takes no typing.
+        Assert.Equal("The cell takes no typing.", Assert.Throws(Of Exception)(Sub() Type(mst111.eshList, 0, 0, "5")).Message)
         Type(mst111.eshList, 1, 0, "本体")
         Type(mst111.eshList, 0, 0, "")
         mst111.btnReg.PerformClick()

@@ -224,6 +224,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Friend ReadOnly m_objSheet As Sheet
         Friend m_intWidth As Integer = 80
         Friend m_blnHidden As Boolean
+        ''' <summary>A locked column takes no typing (set by the sheet layout's Locked setting).</summary>
+        Friend m_blnLocked As Boolean
         Friend m_clrBack As Color = Color.Empty
         Friend m_clrDisabledBack As Color = Color.Empty
         Friend m_objEditor As CellEditor

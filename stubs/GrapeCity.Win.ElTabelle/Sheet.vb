@@ -604,7 +604,9 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     End If
                 Next
                 For i As Integer = 0 To m_lstColumns.Count - 1
-                    Dim intWidth As Integer = Math.Max(m_lstColumns(i).m_intWidth, 2)
+                    ' Mono's scroll bar counts hidden columns' widths: a hidden column keeps the least width in the view.
+                    Dim intWidth As Integer = If(m_lstColumns(i).m_blnHidden, 2, Math.Max(m_lstColumns(i).m_intWidth, 2))
+                    If grd.Columns(i).MinimumWidth > intWidth Then grd.Columns(i).MinimumWidth = intWidth
                     If m_blnAutoExtendLastColumn AndAlso i = intLastVisible Then
                         intWidth = Math.Max(intWidth, intWidth + grd.ClientSize.Width - intWidths - SystemInformation.VerticalScrollBarWidth - 4)
                     End If
@@ -748,12 +750,20 @@ Namespace Global.GrapeCity.Win.ElTabelle
             m_lstRows(intRow).m_intHeight = intHeight
         End Sub
 
+        Friend ReadOnly Property EditListOpen As Boolean
+            Get
+                Return TypeOf m_ctlEdit Is ComboBox AndAlso CType(m_ctlEdit, ComboBox).DroppedDown
+            End Get
+        End Property
+
         ''' <summary>A key pressed in the view or in the edit box: KeyDown first, then the sheet's own handling.</summary>
         Friend Function ViewKey(ByVal keyData As Keys, ByVal blnFromEditor As Boolean) As Boolean
             Dim e As New KeyEventArgs(keyData)
             OnKeyDown(e)
             If e.Handled Then Return True
             Dim keyCode As Keys = keyData And Keys.KeyCode
+            ' An open drop-down list takes Enter to choose its item; the next Enter ends the edit.
+            If keyCode = Keys.Enter AndAlso EditListOpen Then Return False
             Dim intActions() As Integer = m_objShortCuts(keyData)
             If intActions IsNot Nothing Then
                 For Each intAction As Integer In intActions
@@ -763,8 +773,6 @@ Namespace Global.GrapeCity.Win.ElTabelle
             End If
             Select Case keyCode
                 Case Keys.Enter
-                    ' An open drop-down list takes Enter to choose its item; the next Enter ends the edit.
-                    If TypeOf m_ctlEdit Is ComboBox AndAlso CType(m_ctlEdit, ComboBox).DroppedDown Then Return False
                     If EditState AndAlso blnFromEditor AndAlso IsMultiLineEdit() AndAlso (keyData And Keys.Alt) = Keys.Alt Then Return False
                     RunAction(Act.NextRow)
                     Return True
@@ -934,7 +942,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             If Not CanEditSheet() Then Return False
             If objPos.Row >= m_lstRows.Count OrElse objPos.Column >= m_lstColumns.Count Then Return False
             Dim objCell As Cell = m_lstRows(objPos.Row).Cells(objPos.Column)
-            If Not objCell.m_blnEnabled Then Return False
+            If Not objCell.m_blnEnabled OrElse m_lstColumns(objPos.Column).m_blnLocked Then Return False
             Dim objEditor As CellEditor = objCell.Editor
             Return objEditor Is Nothing OrElse objEditor.CanEdit
         End Function
@@ -992,13 +1000,12 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 For Each objItem As ComboItem In objCombo.Items
                     cbo.Items.Add(objItem.Content)
                 Next
-                Dim objIndex As Object = objCell.Value
+                Dim objIndex As Object = objCell.m_objValue
                 If objIndex IsNot Nothing AndAlso CInt(objIndex) < cbo.Items.Count Then cbo.SelectedIndex = CInt(objIndex)
                 If objCombo.Editable AndAlso cbo.SelectedIndex < 0 Then cbo.Text = objCell.Text
                 If strFirst IsNot Nothing Then
                     If objCombo.Editable Then
                         cbo.Text = strFirst
-                        cbo.SelectionStart = cbo.Text.Length
                     Else
                         For i As Integer = 0 To objCombo.Items.Count - 1
                             If objCombo.Items(i).Content.StartsWith(strFirst, StringComparison.OrdinalIgnoreCase) Then
@@ -1052,6 +1059,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
             AddHandler ctlEdit.KeyDown, AddressOf EditKeyDown
             m_grdView.Controls.Add(ctlEdit)
             ctlEdit.Focus()
+            ' Mono selects a drop-down box's whole text when it takes the focus: the caret goes after the typed key.
+            If strFirst IsNot Nothing AndAlso TypeOf ctlEdit Is ComboBox AndAlso CType(ctlEdit, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then CType(ctlEdit, ComboBox).Select(ctlEdit.Text.Length, 0)
             AddHandler ctlEdit.Leave, AddressOf EditLeave
             If TypeOf ctlEdit Is ComboBox AndAlso strFirst Is Nothing AndAlso m_ctlEdit Is ctlEdit Then CType(ctlEdit, ComboBox).DroppedDown = True
             Return True
@@ -1429,6 +1438,12 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     If m_objSheet.ViewKey(keyData, m_objSheet.EditState) Then Return True
             End Select
             Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            ' Enter reaches an open drop-down list: Mono's grid would move to the next row first.
+            If (keyData And Keys.KeyCode) = Keys.Enter AndAlso m_objSheet.EditListOpen Then Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End Function
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

@@ -7,6 +7,7 @@
 '   Header=Code|Name|Memo     the texts of one header row (one Header line per header row)
 '   Width=80|200|200          column widths in pixels
 '   Hidden=2                  indexes of hidden columns
+'   Locked=0                  indexes of columns that take no typing
 '   RowHeaders=False          whether the row numbers show
 '   ViewMode=Display          the sheet's view mode (a list that takes no typing)
 
@@ -22,6 +23,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Public ReadOnly Property Headers As New List(Of String())
         Public Property Widths As Integer() = New Integer() {}
         Public Property HiddenColumns As Integer() = New Integer() {}
+        Public Property LockedColumns As Integer() = New Integer() {}
         Public Property RowHeadersVisible As Boolean? = Nothing
         Public Property ViewMode As ViewMode? = Nothing
         ''' <summary>Reads the text form described at the top of this file.</summary>
@@ -38,6 +40,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     Case "header" : objData.Headers.Add(strValue.Split("|"c))
                     Case "width" : objData.Widths = ToNumbers(strValue)
                     Case "hidden" : objData.HiddenColumns = ToNumbers(strValue)
+                    Case "locked" : objData.LockedColumns = ToNumbers(strValue)
                     Case "rowheaders" : objData.RowHeadersVisible = Boolean.Parse(strValue.Trim)
                     Case "viewmode" : objData.ViewMode = CType([Enum].Parse(GetType(ViewMode), strValue.Trim), ViewMode)
                     Case Else : Throw New FormatException("Unknown sheet layout setting: " & strKey)
@@ -51,7 +54,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                            .Select(Function(s) Integer.Parse(s.Trim, CultureInfo.InvariantCulture)).ToArray
         End Function
 
-        ''' <summary>Lays the sheet out: its size, header rows and texts, widths, hidden columns, view mode.</summary>
+        ''' <summary>Lays the sheet out: its size, header rows and texts, widths, hidden and locked columns, view mode.</summary>
         Friend Sub ApplyTo(ByVal objSheet As Sheet)
             Dim intColumns As Integer = Columns
             If intColumns < 0 Then
@@ -70,6 +73,9 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Next
             For Each intCol As Integer In HiddenColumns
                 If intCol >= 0 AndAlso intCol < intColumns Then objSheet.Columns(intCol).Hidden = True
+            Next
+            For Each intCol As Integer In LockedColumns
+                If intCol >= 0 AndAlso intCol < intColumns Then objSheet.Columns(intCol).m_blnLocked = True
             Next
             If RowHeadersVisible.HasValue Then objSheet.RowHeaders.Visible = RowHeadersVisible.Value
             If ViewMode.HasValue Then objSheet.ViewMode = ViewMode.Value
