@@ -75,6 +75,33 @@ Public Class frmREG010
         End Try
     End Sub
 
+    ''' <summary>
+    ''' 検索：開いている画面の一覧(eshList)で、アクティブセルの次から入力文字を含むセルを探す
+    ''' </summary>
+    Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
+        Try
+            If e.KeyCode <> Keys.Enter OrElse txtSearch.Text = "" OrElse Me.ActiveMdiChild Is Nothing Then Exit Sub
+            Dim sh As GrapeCity.Win.ElTabelle.Sheet = TryCast(Me.ActiveMdiChild.Controls.Find("eshList", True).FirstOrDefault(), GrapeCity.Win.ElTabelle.Sheet)
+            If sh Is Nothing Then Exit Sub
+            e.SuppressKeyPress = True
+            Dim intCount As Integer = sh.MaxRows * sh.MaxColumns
+            Dim intStart As Integer = sh.ActivePosition.Row * sh.MaxColumns + sh.ActivePosition.Column
+            For intLoop As Integer = 1 To intCount
+                Dim intCell As Integer = (intStart + intLoop) Mod intCount
+                Dim intRow As Integer = intCell \ sh.MaxColumns
+                Dim intCol As Integer = intCell Mod sh.MaxColumns
+                If Not sh.Columns(intCol).Hidden AndAlso sh(intCol, intRow).Text.Contains(txtSearch.Text) Then
+                    sh.ActivePosition = New GrapeCity.Win.ElTabelle.Position(intCol, intRow)
+                    sh.Focus()
+                    Exit Sub
+                End If
+            Next
+            G_fncMsgBox(G_MSG_CD_I0002, MsgBoxStyle.Information, My.Application.Info.Title)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
     Private Sub mnuEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEnd.Click
         Me.Close()
     End Sub

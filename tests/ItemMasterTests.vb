@@ -149,6 +149,28 @@ Public Class ItemMasterTests
     End Sub
 
     <Fact>
+    Public Sub SearchBox_FindsTheNextCellHoldingTheText_OnFromTheTop()
+        G_objDbClient.ExecuteNonQuery("INSERT INTO BMT003 (CUST_CD, CUST_NM, DEL_FLG) VALUES ('0001', 'Acme', 0), ('0002', 'Beta Works', 0), ('0003', 'Gamma Build', 0)")
+        Dim sh = Open(Of frmMST003)(main.mnuMST003).eshList
+        Dim found As New List(Of String)
+        For Each strText In {"Build", "e", "e", "e"}
+            main.txtSearch.Text = strText
+            Press(main.txtSearch.TextBox, Keys.Enter)
+            found.Add(sh(sh.ActivePosition.Column, sh.ActivePosition.Row).Text)
+        Next
+        Assert.Equal({"Gamma Build", "Acme", "Beta Works", "Acme"}, found)
+        Assert.True(sh.ContainsFocus)
+        main.txtSearch.Text = "Zeta"
+        Press(main.txtSearch.TextBox, Keys.Enter)
+        ' A hidden column is not searched: the users' passwords.
+        G_objDbClient.ExecuteNonQuery("INSERT INTO BMT001 (USER_CD, USER_NM, PSWD, DEL_FLG) VALUES ('001', 'Sato', 'secret', 0)")
+        Open(Of frmMST001)(main.mnuMST001)
+        main.txtSearch.Text = "secret"
+        Press(main.txtSearch.TextBox, Keys.Enter)
+        Assert.Equal({"該当データが存在しません。", "該当データが存在しません。"}, Messages)
+    End Sub
+
+    <Fact>
     Public Sub ItemUnit_TypedFreeText_KeepsItsFirstKeyAndEditsAgain()
         Dim sh = Open(Of frmMST022)(main.mnuMST022).eshList
         Dim cbo = DirectCast(TypeKey(sh, 42, 0, "p"c), ComboBox) ' 数量単位, an editable list
