@@ -69,10 +69,13 @@ Namespace Global.DataDynamics.ActiveReports.Document
                 Dim intIndex As Integer = 0
                 AddHandler objPrint.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
-                        ' In points; the graphics start at the printable area, the pages at the paper's corner.
+                        ' In points, scaled to 1/300 inch: libgdiplus rounds each glyph's advance to whole
+                        ' world units, and points are too coarse for 9 and 11 pt text. The graphics start at
+                        ' the printable area, the pages at the paper's corner.
                         e.Graphics.PageUnit = GraphicsUnit.Point
                         e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX * 0.72F, -e.PageSettings.HardMarginY * 0.72F)
-                        Pages(intIndex).Draw(e.Graphics, 72.0F)
+                        e.Graphics.ScaleTransform(72.0F / 300.0F, 72.0F / 300.0F)
+                        Pages(intIndex).Draw(e.Graphics, 300.0F)
                         intIndex += 1
                         e.HasMorePages = intIndex < Pages.Count
                     End Sub
