@@ -97,6 +97,8 @@ Public Class frmREG010
                 End If
             Next
             G_fncMsgBox(G_MSG_CD_I0002, MsgBoxStyle.Information, My.Application.Info.Title)
+            ' The caret goes back into the box; under Mono no key reaches any control until it does.
+            txtSearch.Focus()
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         End Try
