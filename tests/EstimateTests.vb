@@ -9,7 +9,6 @@ Public Class EstimateTests
 
     Public Sub New()
         NewDatabase()
-        G_objDbClient.ExecuteNonQuery("UPDATE BMT001 SET PSWD = 'pw' WHERE USER_CD = '999'")
         For Each strSql In {
             "INSERT INTO BMT003 (CUST_CD, DEL_FLG, CUST_NM, FORMAL_NM1, SALES_USER_CD, PRICE_RANK_CD, TAX_FLG, TAX_UNIT, TAX_ROUND, UNSETTLE_FLG, OUTTYP_FLG, OUT_ORDER) VALUES ('0001', 0, '山田商事', '山田商事株式会社', '999', '01', 0, 0, 5, 0, 0, 1)",
             "INSERT INTO BMT021 (LEVEL_CD, DEL_FLG, LEVEL_NM, LVL1_CD, LVL2_CD, LVL1_NM, LVL2_NM, OUT_ORDER) VALUES ('0101', 0, '部材', '01', '01', '建材', '部材', 1)",
@@ -18,13 +17,7 @@ Public Class EstimateTests
             "INSERT INTO BMT024 (ITEMS_PRICE_CD, FUNC_ID, SUBKEY_CD, ITEMS_CD, PRICE1, PRICE2) VALUES ('A00001-0', 0, '*', 'A00001', 120, 70)"}
             G_objDbClient.ExecuteNonQuery(strSql)
         Next
-        Dialogs(GetType(frmSYS002)) = Sub(f)
-                                          DirectCast(f, frmSYS002).iedPswd.Text = "pw"
-                                          DirectCast(f, frmSYS002).btnOk.PerformClick()
-                                      End Sub
-        Main = New frmREG010
-        Main.Show()
-        PumpUntil(Function() Main.MdiChildren.Length > 0)
+        Main = LogIn()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -64,17 +64,11 @@ Public Class ItemMasterTests
         Application.DoEvents()
     End Sub
 
-    Private Function Open(Of T As Form)(ByVal item As ToolStripMenuItem) As T
-        item.PerformClick()
-        Application.DoEvents()
-        Return main.MdiChildren.OfType(Of T)().Last()
-    End Function
-
     ' ---- the jobs ----
 
     <Fact>
     Public Sub Customers_TwoTypedIn_ShowAgainAfterReopening()
-        Dim mst003 = Open(Of frmMST003)(main.mnuMST003)
+        Dim mst003 = Open(Of frmMST003)(main, main.mnuMST003)
         For Each r In {New With {.Row = 0, .Cd = "1", .Nm = "顧客一", .Tax = "課税"}, New With {.Row = 1, .Cd = "0002", .Nm = "顧客二", .Tax = "非課税"}}
             Type(mst003.eshList, 0, r.Row, r.Cd)
             Type(mst003.eshList, 1, r.Row, r.Nm)
@@ -92,7 +86,7 @@ Public Class ItemMasterTests
         Assert.Equal({G_MSG_CD_I0002, "消費税計算単位を入力してください。", "消費税端数処理を入力してください。", "登録します。よろしいですか？", "登録しました。"}, Messages)
         Assert.Equal("0001|顧客一|999|0|0|0|5|0,0002|顧客二|999|0|1|||0", Scalar("SELECT GROUP_CONCAT(CUST_CD || '|' || CUST_NM || '|' || SALES_USER_CD || '|' || OUTTYP_FLG || '|' || TAX_FLG || '|' || IFNULL(TAX_UNIT, '') || '|' || IFNULL(TAX_ROUND, '') || '|' || UNSETTLE_FLG) FROM (SELECT * FROM BMT003 ORDER BY CUST_CD)"))
         mst003.Close()
-        Dim again = Open(Of frmMST003)(main.mnuMST003)
+        Dim again = Open(Of frmMST003)(main, main.mnuMST003)
         Assert.Equal({"0001", "顧客一", "株式会社顧客一", "内訳書", "課税", "伝票単位", "四捨五入"}, {0, 1, 3, 15, 18, 20, 22}.Select(Function(c) again.eshList.Cells(c, 0).Text))
         Assert.Equal({"0002", "顧客二", "非課税", ""}, {0, 1, 18, 20}.Select(Function(c) again.eshList.Cells(c, 1).Text))
         Assert.Empty(Errors())
@@ -102,7 +96,7 @@ Public Class ItemMasterTests
     Public Sub Company_NameTwoRatesLogoAndSettleDay_ShowAgainAfterReopening()
         Dim strLogo As String = IO.Path.Combine(IO.Directory.CreateDirectory("img").FullName, "logo.png")
         Using bmp As New Bitmap(8, 8) : bmp.Save(strLogo) : End Using
-        Dim mst011 = Open(Of frmMST011)(main.mnuMST011)
+        Dim mst011 = Open(Of frmMST011)(main, main.mnuMST011)
         mst011.iedCompanyNm.Text = ""
         mst011.btnReg.PerformClick()
         mst011.iedCompanyNm.Text = "株式会社見積"
@@ -128,7 +122,7 @@ Public Class ItemMasterTests
         Assert.Equal(0.125, G_fncGetTaxRate(#4/1/2030#))
         Assert.Equal(0.15, G_fncGetTaxRate(#5/1/2031#))
         mst011.Close()
-        Dim again = Open(Of frmMST011)(main.mnuMST011)
+        Dim again = Open(Of frmMST011)(main, main.mnuMST011)
         Assert.Equal({"株式会社見積", "見積太郎", "15日", strLogo}, {again.iedCompanyNm.Text, again.iedUserNm.Text, again.icoSettleD.Text, again.iedLogoFilePath.Text})
         Assert.Equal({"2030/04/01", "12.50", "2031/04/01", "15.00"}, {again.eshList.Cells(0, intRows).Text, again.eshList.Cells(1, intRows).Text, again.eshList.Cells(0, intRows + 1).Text, again.eshList.Cells(1, intRows + 1).Text})
         Assert.Empty(Errors())
@@ -136,9 +130,9 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub Company_OnlyRoundingChanged_CloseAsksFirst()
-        Open(Of frmMST011)(main.mnuMST011).Close()
+        Open(Of frmMST011)(main, main.mnuMST011).Close()
         Assert.Empty(Messages)
-        Dim mst011 = Open(Of frmMST011)(main.mnuMST011)
+        Dim mst011 = Open(Of frmMST011)(main, main.mnuMST011)
         mst011.icoTaxRound.SelectedIndex = mst011.icoTaxRound.SelectedIndex + 1
         Answers.Enqueue(DialogResult.No)
         mst011.Close()
@@ -151,7 +145,7 @@ Public Class ItemMasterTests
     <Fact>
     Public Sub SearchBox_FindsTheNextCellHoldingTheText_OnFromTheTop()
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT003 (CUST_CD, CUST_NM, DEL_FLG) VALUES ('0001', 'Acme', 0), ('0002', 'Beta Works', 0), ('0003', 'Gamma Build', 0)")
-        Dim sh = Open(Of frmMST003)(main.mnuMST003).eshList
+        Dim sh = Open(Of frmMST003)(main, main.mnuMST003).eshList
         Dim found As New List(Of String)
         For Each strText In {"Build", "e", "e", "e"}
             main.txtSearch.Text = strText
@@ -164,7 +158,7 @@ Public Class ItemMasterTests
         Press(main.txtSearch.TextBox, Keys.Enter)
         ' A hidden column is not searched: the users' passwords.
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT001 (USER_CD, USER_NM, PSWD, DEL_FLG) VALUES ('001', 'Sato', 'secret', 0)")
-        Open(Of frmMST001)(main.mnuMST001)
+        Open(Of frmMST001)(main, main.mnuMST001)
         main.txtSearch.Text = "secret"
         Press(main.txtSearch.TextBox, Keys.Enter)
         Assert.Equal({"該当データが存在しません。", "該当データが存在しません。"}, Messages)
@@ -172,7 +166,7 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub ItemUnit_TypedFreeText_KeepsItsFirstKeyAndEditsAgain()
-        Dim sh = Open(Of frmMST022)(main.mnuMST022).eshList
+        Dim sh = Open(Of frmMST022)(main, main.mnuMST022).eshList
         Dim cbo = DirectCast(TypeKey(sh, 42, 0, "p"c), ComboBox) ' 数量単位, an editable list
         Assert.Equal({"p", "1", "0"}, {cbo.Text, CStr(cbo.SelectionStart), CStr(cbo.SelectionLength)}) ' the next key goes after it
         cbo.Text = "pcs"
@@ -187,7 +181,7 @@ Public Class ItemMasterTests
 
     ''' <summary>Codes "001" 色 with 赤 and 青, typed in on the code master and saved.</summary>
     Private Function TypeCodes() As frmMST023
-        Dim mst023 = Open(Of frmMST023)(main.mnuMST023)
+        Dim mst023 = Open(Of frmMST023)(main, main.mnuMST023)
         For Each r In {New With {.Row = 0, .Cd = "1", .Nm = "赤"}, New With {.Row = 1, .Cd = "2", .Nm = "青"}}
             Type(mst023.eshList, 0, r.Row, "1")
             Type(mst023.eshList, 1, r.Row, "色")
@@ -202,7 +196,7 @@ Public Class ItemMasterTests
     Public Sub Codes_TwoTypedIn_ShowAgainAfterReopening()
         TypeCodes().Close()
         Assert.Equal("001|001|色|赤,001|002|色|青", Scalar("SELECT GROUP_CONCAT(DETAIL_PCD || '|' || DETAIL_CODE || '|' || PCD_NM || '|' || DETAIL_CODE_NM) FROM (SELECT * FROM BMT023 ORDER BY DETAIL_CODE)"))
-        Dim again = Open(Of frmMST023)(main.mnuMST023)
+        Dim again = Open(Of frmMST023)(main, main.mnuMST023)
         Assert.Equal({"001", "色", "002", "青"}, {0, 1, 2, 3}.Select(Function(c) again.eshList.Cells(c, 1).Text))
         Assert.Equal({"登録します。よろしいですか？", "登録しました。"}, Messages)
     End Sub
@@ -211,7 +205,7 @@ Public Class ItemMasterTests
     Public Sub Items_TwoLevelsTwoItemsWithComboDetailAndCustomerPrice_ShowAgainAfterReopening()
         TypeCodes().Close()
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT003 (CUST_CD, CUST_NM, DEL_FLG) VALUES ('0001', '顧客一', 0)")
-        Dim mst022 = Open(Of frmMST022)(main.mnuMST022)
+        Dim mst022 = Open(Of frmMST022)(main, main.mnuMST022)
         Dim sh = mst022.eshList
         For Each r In {New With {.Row = 0, .L1 = "1", .N1 = "建具", .L2 = "1", .N2 = "ドア"}, New With {.Row = 1, .L1 = "2", .N1 = "家具", .L2 = "1", .N2 = "棚"}}
             For Each c In {New With {.Col = 0, .Text = r.L1}, New With {.Col = 1, .Text = r.N1}, New With {.Col = 2, .Text = r.L2}, New With {.Col = 3, .Text = r.N2},
@@ -256,7 +250,7 @@ Public Class ItemMasterTests
         Assert.Equal("010101|建具ドア標準|色|1|2|001,020101|家具棚標準|色|1|2|001", Scalar("SELECT GROUP_CONCAT(ITEMS_CD || '|' || ITEMS_NM || '|' || DETAIL1_TITLE || '|' || DETAIL1_ID1 || '|' || DETAIL1_ID2 || '|' || DETAIL1_PCD) FROM (SELECT * FROM BMT022 ORDER BY ITEMS_CD)"))
         Assert.Equal("010101|2|0001|1500", Scalar("SELECT ITEMS_CD || '|' || FUNC_ID || '|' || SUBKEY_CD || '|' || CAST(PRICE1 AS INTEGER) FROM BMT024"))
         mst022.Close()
-        Dim again = Open(Of frmMST022)(main.mnuMST022)
+        Dim again = Open(Of frmMST022)(main, main.mnuMST022)
         Assert.Equal({"01", "建具", "01", "ドア", "01", "標準", "色", "必須入力", "コンボ", "001", "色"}, {0, 1, 2, 3, 4, 5, 6, 7, 9, 11, 12}.Select(Function(c) again.eshList.Cells(c, 0).Text))
         Assert.Equal("02", again.eshList.Cells(0, 1).Text)
         Assert.NotNull(again.eshList.Rows(0).Tag)
@@ -266,7 +260,7 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub CustomerChecks_CodeLengthRequiredFieldsAndDuplicates_SaveNothing()
-        Dim mst003 = Open(Of frmMST003)(main.mnuMST003)
+        Dim mst003 = Open(Of frmMST003)(main, main.mnuMST003)
         Dim sh = mst003.eshList
         Type(sh, 1, 0, "顧客一")
         mst003.btnReg.PerformClick()
@@ -286,7 +280,7 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub CodeChecks_UnknownChildNodeAndDuplicateKey()
-        Dim mst023 = Open(Of frmMST023)(main.mnuMST023)
+        Dim mst023 = Open(Of frmMST023)(main, main.mnuMST023)
         Dim sh = mst023.eshList
         For Each r In {0, 1}
             Type(sh, 0, r, "1")
@@ -336,7 +330,7 @@ Public Class ItemMasterTests
 
     <Fact>
     Public Sub CompanyRates_SameDayTwice_IsRefused()
-        Dim mst011 = Open(Of frmMST011)(main.mnuMST011)
+        Dim mst011 = Open(Of frmMST011)(main, main.mnuMST011)
         Dim sh = mst011.eshList
         mst011.iedAddress1.Text = "東京都"
         mst011.iedUserNm.Text = "見積太郎"

@@ -97,11 +97,6 @@ Public Class MasterTests
         If Failure IsNot Nothing Then Throw New Exception("In a dialog", Failure)
     End Sub
 
-    Private Function Open(Of T As Form)(ByVal item As ToolStripMenuItem) As T
-        item.PerformClick()
-        Return Main.MdiChildren.OfType(Of T)().Last()
-    End Function
-
     ''' <summary>Answers the save dialog of the Excel output as a user: types the file over the proposed name and accepts.</summary>
     Private Shared Sub SaveAs(ByVal strFile As String)
         Dialogs(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)) =
@@ -143,7 +138,7 @@ Public Class MasterTests
 
     <Fact>
     Public Sub Sections_TypedInEditMode_SavedAndShownAgain_ThenExported()
-        Dim mst002 = Open(Of frmMST002)(Main.mnuMST002)
+        Dim mst002 = Open(Of frmMST002)(Main, Main.mnuMST002)
         Assert.True(mst002.btnReg.Visible)
         TypeRow(mst002.eshList, 0, "1", "営業部", "営業", "本社")
         TypeRow(mst002.eshList, 1, "002", "")
@@ -155,7 +150,7 @@ Public Class MasterTests
         Assert.Equal("001|営業部|営業|本社;002|技術部||", Rows("SELECT SECTION_CD, SECTION_NM, SECTION_NM_S, MEMO FROM BMT002 ORDER BY 1"))
         mst002.btnClose.PerformClick()
 
-        mst002 = Open(Of frmMST002)(Main.mnuMST002)
+        mst002 = Open(Of frmMST002)(Main, Main.mnuMST002)
         Assert.Equal({"001", "002", ""}, {mst002.eshList(0, 0).Text, mst002.eshList(0, 1).Text, mst002.eshList(0, 2).Text})
         Dim strFile As String = Path.Combine(Environment.CurrentDirectory, "sections.xls")
         SaveAs(strFile)
@@ -169,7 +164,7 @@ Public Class MasterTests
     <Fact>
     Public Sub Users_TypedWithSectionPickedAndLookedUp_SavedAndShownAgain()
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT002 (SECTION_CD, DEL_FLG, SECTION_NM) VALUES ('001', 0, '営業部'), ('002', 0, '技術部')")
-        Dim mst001 = Open(Of frmMST001)(Main.mnuMST001)
+        Dim mst001 = Open(Of frmMST001)(Main, Main.mnuMST001)
         Assert.Equal(50, mst001.eshList.MaxRows)
         TypeRow(mst001.eshList, 0, "1", "山田", "ヤマダ", "2")
         Assert.Equal({"001", "002", "技術部"}, {mst001.eshList(0, 0).Text, mst001.eshList(3, 0).Text, mst001.eshList(4, 0).Text})
@@ -186,7 +181,7 @@ Public Class MasterTests
         Assert.Contains("登録しました。", Messages)
         mst001.btnClose.PerformClick()
 
-        mst001 = Open(Of frmMST001)(Main.mnuMST001)
+        mst001 = Open(Of frmMST001)(Main, Main.mnuMST001)
         Assert.Equal({"001|山田|ヤマダ|002|技術部", "002|佐藤||001|営業部"},
                      {0, 1}.Select(Function(r) String.Join("|", Enumerable.Range(0, 5).Select(Function(c) mst001.eshList(c, r).Text))))
         Assert.Equal("999", Scalar("SELECT MIN(USER_CD) FROM BMT001 WHERE USER_CD > '002'"))
@@ -195,7 +190,7 @@ Public Class MasterTests
 
     <Fact>
     Public Sub ComponentKinds_Renamed_SavedWithDivisionJoined()
-        Dim mst111 = Open(Of frmMST111)(Main.mnuMST111)
+        Dim mst111 = Open(Of frmMST111)(Main, Main.mnuMST111)
         Assert.Equal("0|指定なし", mst111.eshList(0, 0).Text & "|" & mst111.eshList(1, 0).Text)
         ' The code is the key that 登録 updates by: it takes no typing.
         Assert.Equal("The cell takes no typing.", Assert.Throws(Of Exception)(Sub() Type(mst111.eshList, 0, 0, "5")).Message)
@@ -205,7 +200,7 @@ Public Class MasterTests
         Assert.Contains("登録しました。", Messages)
         Assert.Equal("本体|本体00", Scalar("SELECT KIND_NM || '|' || KIND_DIVISION_NM FROM BMT111"))
         mst111.btnClose.PerformClick()
-        mst111 = Open(Of frmMST111)(Main.mnuMST111)
+        mst111 = Open(Of frmMST111)(Main, Main.mnuMST111)
         Assert.Equal("本体", mst111.eshList(1, 0).Text)
         Check()
     End Sub
@@ -294,7 +289,7 @@ Public Class MasterTests
     <Fact>
     Public Sub Users_ChecksBeforeSaving_NothingWritten()
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT002 (SECTION_CD, DEL_FLG, SECTION_NM) VALUES ('001', 0, '営業部')")
-        Dim mst001 = Open(Of frmMST001)(Main.mnuMST001)
+        Dim mst001 = Open(Of frmMST001)(Main, Main.mnuMST001)
         TypeRow(mst001.eshList, 0, "999", "別人")
         mst001.btnReg.PerformClick()
         TypeRow(mst001.eshList, 0, "1", "山田", "", "001")
@@ -312,7 +307,7 @@ Public Class MasterTests
     <Fact>
     Public Sub Users_HeaderClick_SortsUpThenDown()
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT001 (USER_CD, DEL_FLG, USER_NM) VALUES ('001', 0, '山田'), ('002', 0, '佐藤'), ('003', 0, '鈴木')")
-        Dim mst001 = Open(Of frmMST001)(Main.mnuMST001)
+        Dim mst001 = Open(Of frmMST001)(Main, Main.mnuMST001)
         Dim names = Function() String.Join("|", Enumerable.Range(0, mst001.eshList.MaxRows).Select(Function(r) mst001.eshList(1, r).Text).Where(Function(t) t <> ""))
         HeaderClick(mst001.eshList, 1)
         Assert.Equal("佐藤|山田|鈴木", names())
@@ -324,7 +319,7 @@ Public Class MasterTests
 
     <Fact>
     Public Sub Users_RowHeaderCopiesRow_DownAddsRow_CloseAsks()
-        Dim mst001 = Open(Of frmMST001)(Main.mnuMST001)
+        Dim mst001 = Open(Of frmMST001)(Main, Main.mnuMST001)
         TypeRow(mst001.eshList, 0, "1", "山田")
         DoubleClick(mst001.eshList, -1, 0)
         Assert.Equal({"001", "山田", "001", "山田", ""}, {mst001.eshList(0, 0).Text, mst001.eshList(1, 0).Text, mst001.eshList(0, 1).Text, mst001.eshList(1, 1).Text, mst001.eshList(0, 2).Text})

@@ -11,14 +11,7 @@ Public Class SystemTests
 
     Public Sub New()
         NewDatabase()
-        G_objDbClient.ExecuteNonQuery("UPDATE BMT001 SET PSWD = 'pw' WHERE USER_CD = '999'")
-        Dialogs(GetType(frmSYS002)) = Sub(f)
-                                           DirectCast(f, frmSYS002).iedPswd.Text = "pw"
-                                           DirectCast(f, frmSYS002).btnOk.PerformClick()
-                                       End Sub
-        Main = New frmREG010
-        Main.Show()
-        PumpUntil(Function() Main.MdiChildren.Length > 0)
+        Main = LogIn()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -27,11 +20,6 @@ Public Class SystemTests
         Next
         Main.Dispose()
     End Sub
-
-    Private Function Open(Of T As Form)(ByVal item As ToolStripMenuItem) As T
-        item.PerformClick()
-        Return Main.MdiChildren.OfType(Of T)().Last()
-    End Function
 
     ''' <summary>Answers the next colour dialog: the colour typed into its Red, Green and Blue boxes, then OK.</summary>
     Private Shared Sub ChooseColour(ByVal objColor As Color)
@@ -62,7 +50,7 @@ Public Class SystemTests
 
     <Fact>
     Public Sub Register_TwoColoursAndCaption_ShowOnEstimateEntryOpenedNext()
-        Dim sys901 = Open(Of frmSYS901)(Main.mnuSYS901)
+        Dim sys901 = Open(Of frmSYS901)(Main, Main.mnuSYS901)
         ChooseColour(Color.FromArgb(0, 0, 160))
         sys901.btnFuncColor.PerformClick()
         PumpUntil(Function() sys901.lblFuncColor.BackColor.B = 160)
@@ -79,12 +67,12 @@ Public Class SystemTests
         sys901.btnClose.PerformClick()
         Assert.Equal({"登録します。よろしいですか？", "登録しました。"}, Messages)
 
-        Dim reg011 = Open(Of frmREG011)(Main.mnuEstInsert)
+        Dim reg011 = Open(Of frmREG011)(Main, Main.mnuEstInsert)
         Assert.Equal(Color.FromArgb(0, 0, 160).ToArgb(), reg011.btnReg.BackColor.ToArgb())
         Assert.Equal(Color.Red.ToArgb(), reg011.btnTabBasic.ForeColor.ToArgb())
         Assert.Equal("件名", reg011.lblBrandNm.Text)
 
-        sys901 = Open(Of frmSYS901)(Main.mnuSYS901)
+        sys901 = Open(Of frmSYS901)(Main, Main.mnuSYS901)
         Assert.Equal(Color.FromArgb(0, 0, 160).ToArgb(), sys901.lblFuncColor.BackColor.ToArgb())
         Assert.Equal(Color.Red.ToArgb(), sys901.lblGroupFColor.BackColor.ToArgb())
         Assert.Equal("件名", sys901.eshList(2, 0).Text)
@@ -93,7 +81,7 @@ Public Class SystemTests
 
     <Fact>
     Public Sub Colours_AreStoredAsWin32Numbers_DefaultsUntilSaved()
-        Dim sys901 = Open(Of frmSYS901)(Main.mnuSYS901)
+        Dim sys901 = Open(Of frmSYS901)(Main, Main.mnuSYS901)
         Assert.Equal(Color.FromArgb(0, 112, 112).ToArgb(), sys901.lblFuncColor.BackColor.ToArgb())
         sys901.btnReg.PerformClick()
         ' red + green * 256 + blue * 65536, the six in the order VALUE1..VALUE6
@@ -113,7 +101,7 @@ Public Class SystemTests
     <Fact>
     Public Sub StandardReset_CopiesStandardCaptions_SavedOnlyByRegister_CloseAsksWhenEdited()
         G_objDbClient.ExecuteNonQuery("UPDATE SAT001 SET VALUE2 = '件名' WHERE KIND_CD = 'SYSTEM_PROPERTY' AND CODE = '01'")
-        Dim sys901 = Open(Of frmSYS901)(Main.mnuSYS901)
+        Dim sys901 = Open(Of frmSYS901)(Main, Main.mnuSYS901)
         Type(sys901.eshList, 2, 1, "納品日")
         Answers.Enqueue(DialogResult.No)
         sys901.btnClose.PerformClick()
@@ -130,7 +118,7 @@ Public Class SystemTests
 
     <Fact>
     Public Sub Interface_OpensWithGroupsDisabled_AndCloses()
-        Dim sys902 = Open(Of frmSYS902)(Main.mnuSYS902)
+        Dim sys902 = Open(Of frmSYS902)(Main, Main.mnuSYS902)
         Assert.False(sys902.grpMaster.Enabled Or sys902.grpEst.Enabled Or sys902.grpMasterConfig.Enabled)
         Assert.True(sys902.btnClose.Enabled)
         Assert.Equal(sys902.lblEstNo2.Right + 8, sys902.iedEstNo1To.Left)

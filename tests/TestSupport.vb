@@ -43,6 +43,26 @@ Public Module TestSupport
         End If
     End Sub
 
+    ''' <summary>Starts the main window and logs user 999 in with password pw, as a user does; gives it once its first screen is open.</summary>
+    Public Function LogIn() As frmREG010
+        G_objDbClient.ExecuteNonQuery("UPDATE BMT001 SET PSWD = 'pw' WHERE USER_CD = '999'")
+        Dialogs(GetType(frmSYS002)) = Sub(f)
+                                          DirectCast(f, frmSYS002).iedPswd.Text = "pw"
+                                          DirectCast(f, frmSYS002).btnOk.PerformClick()
+                                      End Sub
+        Dim main As New frmREG010
+        main.Show()
+        PumpUntil(Function() main.MdiChildren.Length > 0)
+        Return main
+    End Function
+
+    ''' <summary>Opens a screen from the main window's menu, lets it load, and gives it.</summary>
+    Public Function Open(Of T As Form)(ByVal main As frmREG010, ByVal item As ToolStripMenuItem) As T
+        item.PerformClick()
+        Application.DoEvents()
+        Return main.MdiChildren.OfType(Of T)().Last()
+    End Function
+
     ''' <summary>The first value of a one-value query.</summary>
     Public Function Scalar(ByVal strSql As String) As String
         Return G_objDbClient.ExecuteScalar(strSql) & ""
