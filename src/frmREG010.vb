@@ -81,8 +81,10 @@ Public Class frmREG010
     Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
         Try
             If e.KeyCode <> Keys.Enter OrElse txtSearch.Text = "" OrElse Me.ActiveMdiChild Is Nothing Then Exit Sub
-            Dim sh As GrapeCity.Win.ElTabelle.Sheet = TryCast(Me.ActiveMdiChild.Controls.Find("eshList", True).FirstOrDefault(), GrapeCity.Win.ElTabelle.Sheet)
-            If sh Is Nothing Then Exit Sub
+            Dim frm As Form = Me.ActiveMdiChild
+            Dim sh As GrapeCity.Win.ElTabelle.Sheet = TryCast(frm.Controls.Find("eshList", True).FirstOrDefault(), GrapeCity.Win.ElTabelle.Sheet)
+            ' A list that isn't shown (hidden, or beyond the edge of a narrowed screen) is not searched.
+            If sh Is Nothing OrElse Not sh.Visible OrElse Not frm.ClientRectangle.IntersectsWith(frm.RectangleToClient(sh.RectangleToScreen(sh.ClientRectangle))) Then Exit Sub
             e.SuppressKeyPress = True
             Dim intCount As Integer = sh.MaxRows * sh.MaxColumns
             Dim intStart As Integer = sh.ActivePosition.Row * sh.MaxColumns + sh.ActivePosition.Column

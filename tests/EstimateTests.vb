@@ -234,6 +234,29 @@ Public Class EstimateTests
     End Sub
 
     <Fact>
+    Public Sub DetailSheet_KeysPassMergesAndHiddenColumns_LockedValueTakesNoTyping()
+        Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
+        reg.btnTabDetail.PerformClick()
+        AddLines(reg, {}, {"A00001", 10, 0}, {"A00002", 2, 0})
+        Dim sh = reg.eshDetail
+        sh.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, 0)
+        Dim lstReached As New List(Of String)
+        For i As Integer = 1 To 9
+            Press(View(sh), Keys.Tab)
+            lstReached.Add(sh.ActivePosition.Column & "," & sh.ActivePosition.Row)
+        Next
+        ' A line's top row merges title 2-3 and value 4-5, its bottom row memo 0-1; 6 on are hidden.
+        Assert.Equal({"1,0", "2,0", "4,0", "0,1", "2,1", "3,1", "4,1", "5,1", "0,2"}, lstReached)
+        sh.ActivePosition = New GrapeCity.Win.ElTabelle.Position(5, 1)
+        Press(View(sh), Keys.Right)
+        Assert.Equal(5, sh.ActivePosition.Column)
+        ' The covered half of the locked value (as a click makes it active) takes no typing.
+        sh.ActivePosition = New GrapeCity.Win.ElTabelle.Position(5, 0)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(View(sh), {New KeyPressEventArgs("1"c)})
+        Assert.False(sh.EditState)
+    End Sub
+
+    <Fact>
     Public Sub Register_ChecksCustomerLinesAndDates()
         Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
         reg.btnReg.PerformClick()

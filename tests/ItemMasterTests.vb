@@ -24,18 +24,6 @@ Public Class ItemMasterTests
 
     ' ---- typing into a grid as a user does: the keys reach the grid's view ----
 
-    Private Shared Function View(ByVal sheet As Sheet) As Control
-        Return sheet.Controls.OfType(Of DataGridView)().First()
-    End Function
-
-    Private Shared Sub Press(ByVal ctl As Control, ByVal key As Keys)
-        Dim msg As Message = Message.Create(ctl.Handle, &H100, CType(CInt(key And Keys.KeyCode), IntPtr), IntPtr.Zero)
-        If Not ctl.PreProcessMessage(msg) Then
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(key)})
-        End If
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Types a text (or picks a list entry) into a cell and presses Enter.</summary>
     Private Shared Sub Type(ByVal sheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer, ByVal strText As String)
         Dim box As Control = TypeKey(sheet, intCol, intRow, strText(0))
@@ -77,6 +65,14 @@ Public Class ItemMasterTests
             Type(mst003.eshList, 18, r.Row, r.Tax)
             Type(mst003.eshList, 24, r.Row, "通常")
         Next
+        ' 非課税 then 課税 again: the unit gets its list back, and F2 opens it with nothing chosen.
+        Type(mst003.eshList, 18, 0, "非課税")
+        Type(mst003.eshList, 18, 0, "課税")
+        mst003.eshList.ActivePosition = New Position(20, 0)
+        Press(View(mst003.eshList), Keys.F2)
+        Dim cbo = View(mst003.eshList).Controls.OfType(Of ComboBox)().Last()
+        Assert.Equal(-1, cbo.SelectedIndex)
+        Press(cbo, Keys.Escape)
         mst003.btnReg.PerformClick()
         Type(mst003.eshList, 20, 0, "伝票単位")
         mst003.btnReg.PerformClick()
@@ -161,7 +157,44 @@ Public Class ItemMasterTests
         Open(Of frmMST001)(main, main.mnuMST001)
         main.txtSearch.Text = "secret"
         Press(main.txtSearch.TextBox, Keys.Enter)
+        ' Nor a list that isn't shown: the company's tax rates beyond the edge of its narrow view.
+        Dim rates = Open(Of frmMST011)(main, main.mnuMST011).eshList
+        Dim objActive As Position = rates.ActivePosition
+        main.txtSearch.Text = "10"
+        Press(main.txtSearch.TextBox, Keys.Enter)
+        Assert.Equal({objActive.Column, objActive.Row}, {rates.ActivePosition.Column, rates.ActivePosition.Row})
+        Assert.False(rates.ContainsFocus)
         Assert.Equal({"該当データが存在しません。", "該当データが存在しません。"}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub Items_ArrowsCrossHiddenColumns_TabAndScrollBarShowCellsWhole()
+        Dim sh = Open(Of frmMST022)(main, main.mnuMST022).eshList
+        Dim grd = View(sh)
+        ' A cell shows whole when it lies within the view, left of the vertical scroll bar.
+        Dim isWhole = Function(c As Integer) As Boolean
+                          Dim rc As Rectangle = grd.GetCellDisplayRectangle(c, 0, False)
+                          Return rc.Width = grd.Columns(c).Width AndAlso rc.Right <= grd.Controls.OfType(Of VScrollBar)().First().Left
+                      End Function
+        sh.ActivePosition = New Position(44, 0) ' 単位数値: left of it, 数量単位 and a hidden column
+        Press(grd, Keys.Left)
+        Assert.Equal(42, sh.ActivePosition.Column)
+        Press(grd, Keys.Right)
+        Assert.Equal(44, sh.ActivePosition.Column)
+        ' The scroll bar at its right end shows the last column whole.
+        sh.ActivePosition = New Position(0, 0)
+        Dim bar = grd.Controls.OfType(Of HScrollBar)().First()
+        bar.Value = bar.Maximum - bar.LargeChange + 1
+        GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, bar.Value)})
+        Assert.True(isWhole(sh.MaxColumns - 1))
+        ' Tab along the row shows each cell it reaches whole.
+        sh.ActivePosition = New Position(0, 0)
+        Dim lstCut As New List(Of Integer)
+        Do
+            Press(grd, Keys.Tab)
+            If Not isWhole(sh.ActivePosition.Column) Then lstCut.Add(sh.ActivePosition.Column)
+        Loop While sh.ActivePosition.Row = 0
+        Assert.Empty(lstCut)
     End Sub
 
     <Fact>

@@ -32,11 +32,6 @@ Public Class MasterTests
         Main.Dispose()
     End Sub
 
-    ''' <summary>The DataGridView a user sees and clicks in a sheet.</summary>
-    Private Shared Function View(ByVal sheet As Control) As DataGridView
-        Return sheet.Controls.OfType(Of DataGridView)().First()
-    End Function
-
     Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
         ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
     End Sub

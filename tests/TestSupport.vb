@@ -63,6 +63,20 @@ Public Module TestSupport
         Return main.MdiChildren.OfType(Of T)().Last()
     End Function
 
+    ''' <summary>The DataGridView a user sees, clicks and types in a sheet.</summary>
+    Public Function View(ByVal sheet As Control) As DataGridView
+        Return sheet.Controls.OfType(Of DataGridView)().First()
+    End Function
+
+    ''' <summary>Presses a key on a control as the keyboard does: the command keys first, then KeyDown.</summary>
+    Public Sub Press(ByVal ctl As Control, ByVal key As Keys)
+        Dim msg As Message = Message.Create(ctl.Handle, &H100, CType(CInt(key And Keys.KeyCode), IntPtr), IntPtr.Zero)
+        If Not ctl.PreProcessMessage(msg) Then
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(key)})
+        End If
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The first value of a one-value query.</summary>
     Public Function Scalar(ByVal strSql As String) As String
         Return G_objDbClient.ExecuteScalar(strSql) & ""

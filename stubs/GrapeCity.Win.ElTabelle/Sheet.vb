@@ -6,6 +6,7 @@
 ' around an edit, CellDoubleClick, the header clicks and KeyDown.
 
 Imports System.ComponentModel
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports GrapeCity.Win.ElTabelle.Editors
 Imports Act = GrapeCity.Win.ElTabelle.KeyAction
@@ -378,6 +379,12 @@ Namespace Global.GrapeCity.Win.ElTabelle
             Return Nothing
         End Function
 
+        ''' <summary>The first cell of the merge that covers the position, else the position itself.</summary>
+        Private Function MergeFirst(ByVal objPos As Position) As Position
+            Dim objRange As Range = MergeAt(objPos.Column, objPos.Row)
+            Return If(objRange Is Nothing, objPos, New Position(objRange.FirstColumn, objRange.FirstRow))
+        End Function
+
         ''' <summary>Sets the lines of a range: its outer edges and the lines between its cells, as borders names.</summary>
         Public Sub SetBorder(ByVal range As Range, ByVal borderLine As BorderLine, ByVal borders As Borders)
             Dim objRange As Range = range.Resolve(MaxColumns, MaxRows)
@@ -646,6 +653,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     Dim dgcCurrent As DataGridViewCell = grd.CurrentCell
                     If dgcCurrent Is Nothing OrElse dgcCurrent.ColumnIndex <> m_objActive.Column OrElse dgcCurrent.RowIndex <> m_objActive.Row Then
                         grd.CurrentCell = grd.Rows(m_objActive.Row).Cells(m_objActive.Column)
+                        ScrollToActive()
                     End If
                 ElseIf grd.CurrentCell IsNot Nothing Then
                     ' A hidden active cell can't be shown: the cell the view shows as current is the active one.
@@ -657,6 +665,12 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 m_blnSyncing = blnWasSyncing
             End Try
             If m_blnRedraw Then m_grdView.Invalidate()
+        End Sub
+
+        ''' <summary>Scrolls the view as little as shows the active cell (its whole merge) whole.</summary>
+        Private Sub ScrollToActive()
+            Dim objRange As Range = If(MergeAt(m_objActive.Column, m_objActive.Row), New Range(m_objActive.Column, m_objActive.Row, m_objActive.Column, m_objActive.Row))
+            m_grdView.ShowColumns(objRange.FirstColumn, objRange.LastColumn, True)
         End Sub
 
         ''' <summary>Width in pixels of the cell, or of its merged block when it heads one.</summary>
@@ -786,6 +800,12 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 Case Keys.F2
                     If Not EditState Then BeginEdit(Nothing)
                     Return True
+                Case Keys.Left, Keys.Right
+                    ' Mono's grid steps onto hidden columns: the sheet moves itself.
+                    If Not blnFromEditor AndAlso keyData = keyCode Then
+                        MoveActive(If(keyCode = Keys.Left, -1, 1), 0, False)
+                        Return True
+                    End If
                 Case Keys.Up, Keys.Down
                     If blnFromEditor AndAlso EditState AndAlso Not IsMultiLineEdit() AndAlso Not TypeOf m_ctlEdit Is ComboBox Then
                         EndEdit(True, True)
@@ -835,9 +855,10 @@ Namespace Global.GrapeCity.Win.ElTabelle
         End Sub
 
         ''' <summary>
-        ''' Moves the active cell by a step, over hidden columns and rows (and disabled cells when
-        ''' SelectableArea is AllLocked); with blnWrap a step past the last column goes on to the
-        ''' next row. The move goes through the view, so LeaveCell/EnteredCell are raised.
+        ''' Moves the active cell by a step, over hidden columns and rows, the covered part of a
+        ''' merge (and disabled cells when SelectableArea is AllLocked); with blnWrap a step past the
+        ''' last column goes on to the next row. The move goes through the view, so
+        ''' LeaveCell/EnteredCell are raised.
         ''' </summary>
         Private Sub MoveActive(ByVal intDCol As Integer, ByVal intDRow As Integer, ByVal blnWrap As Boolean)
             If m_lstRows.Count = 0 OrElse m_lstColumns.Count = 0 Then Return
@@ -857,6 +878,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 End If
                 If intRow < 0 OrElse intRow >= m_lstRows.Count OrElse intCol < 0 OrElse intCol >= m_lstColumns.Count Then Return
                 If m_lstColumns(intCol).m_blnHidden OrElse m_lstRows(intRow).m_blnHidden Then Continue For
+                Dim objMerge As Range = MergeAt(intCol, intRow)
+                If objMerge IsNot Nothing AndAlso (objMerge.FirstColumn <> intCol OrElse objMerge.FirstRow <> intRow) Then Continue For
                 If SelectableArea = SelectableArea.AllLocked AndAlso Not m_lstRows(intRow).Cells(intCol).m_blnEnabled Then Continue For
                 If m_blnLayoutDirty Then SyncView()
                 Try
@@ -865,6 +888,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     Return
                 End Try
                 ViewCurrentCellChanged()
+                ScrollToActive()
                 Return
             Next
         End Sub
@@ -941,6 +965,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
         Private Function CanEditCell(ByVal objPos As Position) As Boolean
             If Not CanEditSheet() Then Return False
             If objPos.Row >= m_lstRows.Count OrElse objPos.Column >= m_lstColumns.Count Then Return False
+            objPos = MergeFirst(objPos) ' a merge takes typing as its first cell does
             Dim objCell As Cell = m_lstRows(objPos.Row).Cells(objPos.Column)
             If Not objCell.m_blnEnabled OrElse m_lstColumns(objPos.Column).m_blnLocked Then Return False
             Dim objEditor As CellEditor = objCell.Editor
@@ -982,7 +1007,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
             If EditState Then Return True
             If Not CanEditCell(m_objActive) Then Return False
             If m_blnLayoutDirty Then SyncView()
-            Dim objPos As Position = m_objActive
+            Dim objPos As Position = MergeFirst(m_objActive)
             Dim objCell As Cell = Me(objPos.Column, objPos.Row)
             Dim objEditor As CellEditor = objCell.Editor
             If TypeOf objEditor Is CheckBoxEditor Then
@@ -1000,7 +1025,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 For Each objItem As ComboItem In objCombo.Items
                     cbo.Items.Add(objItem.Content)
                 Next
-                Dim objIndex As Object = objCell.m_objValue
+                Dim objIndex As Object = objCombo.Normalize(objCell.m_objValue) ' a stored value that is no index (a text left by another editor) chooses nothing
                 If objIndex IsNot Nothing AndAlso CInt(objIndex) < cbo.Items.Count Then cbo.SelectedIndex = CInt(objIndex)
                 If objCombo.Editable AndAlso cbo.SelectedIndex < 0 Then cbo.Text = objCell.Text
                 If strFirst IsNot Nothing Then
@@ -1337,6 +1362,9 @@ Namespace Global.GrapeCity.Win.ElTabelle
     ''' <summary>The DataGridView inside a Sheet: shows the sheet's cells and passes mouse and keys to it.</summary>
     Friend Class SheetGrid
         Inherits DataGridView
+        ' Mono's grid shows whole columns from this index on; its own scrolling counts hidden columns
+        ' and leaves a wide cell, or the last column at the scroll bar's end, cut. The sheet sets it.
+        Private Shared ReadOnly s_fldFirstColumn As FieldInfo = GetType(DataGridView).GetField("first_col_index", BindingFlags.Instance Or BindingFlags.NonPublic)
         Private ReadOnly m_objSheet As Sheet
         Private m_blnClickOnActive As Boolean
 
@@ -1353,6 +1381,39 @@ Namespace Global.GrapeCity.Win.ElTabelle
             BackgroundColor = SystemColors.AppWorkspace
             GridColor = Color.Silver
             StandardTab = False
+            AddHandler HorizontalScrollBar.Scroll, AddressOf HorizontalScrolled
+        End Sub
+
+        ''' <summary>After Mono's own handling: the scroll bar at its right end shows the last column whole.</summary>
+        Private Sub HorizontalScrolled(ByVal sender As Object, ByVal e As ScrollEventArgs)
+            If e.NewValue < HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1 Then Return
+            For i As Integer = ColumnCount - 1 To 0 Step -1
+                If Columns(i).Visible Then
+                    ShowColumns(i, i, False)
+                    Return
+                End If
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Scrolls as little as shows columns intFirst to intLast whole (from intFirst on when they
+        ''' are wider than the view); with blnThumb the scroll bar's thumb follows.
+        ''' </summary>
+        Friend Sub ShowColumns(ByVal intFirst As Integer, ByVal intLast As Integer, ByVal blnThumb As Boolean)
+            If s_fldFirstColumn Is Nothing Then Return
+            Dim intShown As Integer = Math.Min(CInt(s_fldFirstColumn.GetValue(Me)), intFirst)
+            ' The room for columns: the view less its row headers, vertical scroll bar and two borders.
+            Dim intRoom As Integer = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - 2
+            Do While intShown < intFirst AndAlso Enumerable.Range(intShown, intLast - intShown + 1).Where(Function(i) Columns(i).Visible).Sum(Function(i) Columns(i).Width) > intRoom
+                intShown += 1
+            Loop
+            s_fldFirstColumn.SetValue(Me, intShown)
+            If blnThumb AndAlso HorizontalScrollBar.Visible Then
+                ' Mono reads the thumb as the widths of all the columns left of the first one shown.
+                Dim intValue As Integer = Enumerable.Range(0, intShown).Sum(Function(i) Columns(i).Width)
+                HorizontalScrollBar.Value = Math.Max(HorizontalScrollBar.Minimum, Math.Min(intValue, HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1))
+            End If
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
