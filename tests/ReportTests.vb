@@ -56,6 +56,19 @@ Public Class ReportTests
         Return Items(page).Where(Function(c) c.Name = "Line37").Count()
     End Function
 
+    ''' <summary>Where the text of each page of a PDF ends on the right, in points (poppler's pdftotext); none while the file can't be read yet.</summary>
+    Private Shared Function TextRights(ByVal strPdf As String) As List(Of Double)
+        Dim psi As New ProcessStartInfo("pdftotext", "-bbox """ & strPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p As Process = Process.Start(psi)
+            Dim strHtml As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Return New List(Of Double)
+            Return strHtml.Split({"<page "}, StringSplitOptions.None).Skip(1).
+                Select(Function(s) Text.RegularExpressions.Regex.Matches(s, "xMax=""([0-9.]+)""").Cast(Of Text.RegularExpressions.Match)().
+                    Select(Function(m) Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)).DefaultIfEmpty(0).Max()).ToList()
+        End Using
+    End Function
+
     ''' <summary>Runs the estimate report of the print dialog's owner, as the report dialog does.</summary>
     Private Shared Function RunReport(ByVal bytMode1 As Byte, ByVal bytMode2 As Byte, ByVal bytMode3 As Byte) As Document.Pages
         Dim no As New NoStructure With {.strNo1 = "E000001", .strNo2 = "0001", .bytMode1 = bytMode1, .bytMode2 = bytMode2, .bytMode3 = bytMode3}
@@ -110,6 +123,10 @@ Public Class ReportTests
         Assert.Equal(Now.ToString("yyyy/MM/dd"), CDate(Scalar("SELECT PRINTOUT_DT FROM BDT012 WHERE EST_NO1 = 'E000001'")).ToString("yyyy/MM/dd"))
         PumpUntil(Function() IO.Directory.GetFiles(pdfDir).Length > pdfs)
         Assert.True(IO.Directory.GetFiles(pdfDir).Length > pdfs, "no PDF under ~/PDF")
+        ' Every page printed at the preview's size: its text reaches past the middle of the A4 paper.
+        Dim strPdf As String = IO.Directory.GetFiles(pdfDir).OrderBy(Function(s) IO.File.GetLastWriteTime(s)).Last()
+        PumpUntil(Function() TextRights(strPdf).Count = 3)
+        Assert.All(TextRights(strPdf), Sub(x) Assert.InRange(x, 595 / 2, 595))
     End Sub
 
     <Fact>

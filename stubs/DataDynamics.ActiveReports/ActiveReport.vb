@@ -124,10 +124,9 @@ Namespace Global.DataDynamics.ActiveReports
                 objText.Text = CStr(e.Attribute("Text")) & ""
                 objText.BackColor = Colour(e, "BackColor", objText.BackColor)
                 objText.ForeColor = Colour(e, "ForeColor", objText.ForeColor)
-                objText.Font = New Font(If(CStr(e.Attribute("FontName")), objText.Font.Name),
-                                        Num(e, "FontSize", objText.Font.Size),
-                                        If(CStr(e.Attribute("Bold")) = "True", FontStyle.Bold, FontStyle.Regular),
-                                        GraphicsUnit.Point)
+                objText.Font = TextControl.FontOf(If(CStr(e.Attribute("FontName")), objText.Font.Name),
+                                                  Num(e, "FontSize", objText.Font.Size),
+                                                  If(CStr(e.Attribute("Bold")) = "True", FontStyle.Bold, FontStyle.Regular))
                 Select Case CStr(e.Attribute("Alignment"))
                     Case "Center" : objText.Alignment = StringAlignment.Center
                     Case "Right" : objText.Alignment = StringAlignment.Far

@@ -43,11 +43,22 @@ Namespace Global.DataDynamics.ActiveReports
     Public MustInherit Class TextControl
         Inherits ARControl
 
+        ' One font per name, size and style, kept for the life of the program: a font (or its family)
+        ' left to the finalizer is freed there by libgdiplus while the UI thread draws.
+        Private Shared ReadOnly s_dicFonts As New Dictionary(Of String, Font)
+
         Public Property Text As String = ""
         Public Property BackColor As Color = Color.Transparent
         Public Property ForeColor As Color = Color.Black
-        Public Property Font As Font = New Font("IPAGothic", 9.0F, FontStyle.Regular, GraphicsUnit.Point)
+        Public Property Font As Font = FontOf("IPAGothic", 9.0F, FontStyle.Regular)
         Public Property Alignment As StringAlignment = StringAlignment.Near
+
+        ''' <summary>The point font of the name, size and style, made once.</summary>
+        Friend Shared Function FontOf(ByVal name As String, ByVal size As Single, ByVal style As FontStyle) As Font
+            Dim strKey As String = name & "|" & size & "|" & style
+            If Not s_dicFonts.ContainsKey(strKey) Then s_dicFonts(strKey) = New Font(name, size, style, GraphicsUnit.Point)
+            Return s_dicFonts(strKey)
+        End Function
 
         Friend Overrides Sub Draw(ByVal g As Graphics, ByVal k As Single)
             If BackColor.A <> 0 Then

@@ -69,6 +69,8 @@ Namespace Global.DataDynamics.ActiveReports.Document
                 Dim intIndex As Integer = 0
                 AddHandler objPrint.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
+                        ' Mono hands every page of a job the same Graphics: each page starts from its transform.
+                        Dim objState As Drawing2D.GraphicsState = e.Graphics.Save()
                         ' In points, scaled to 1/300 inch: libgdiplus rounds each glyph's advance to whole
                         ' world units, and points are too coarse for 9 and 11 pt text. The graphics start at
                         ' the printable area, the pages at the paper's corner.
@@ -76,6 +78,7 @@ Namespace Global.DataDynamics.ActiveReports.Document
                         e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX * 0.72F, -e.PageSettings.HardMarginY * 0.72F)
                         e.Graphics.ScaleTransform(72.0F / 300.0F, 72.0F / 300.0F)
                         Pages(intIndex).Draw(e.Graphics, 300.0F)
+                        e.Graphics.Restore(objState)
                         intIndex += 1
                         e.HasMorePages = intIndex < Pages.Count
                     End Sub
