@@ -58,7 +58,7 @@ Public Class ReportTests
 
     ''' <summary>Where the text of each page of a PDF ends on the right, in points (poppler's pdftotext); none while the file can't be read yet.</summary>
     Private Shared Function TextRights(ByVal strPdf As String) As List(Of Double)
-        Dim psi As New ProcessStartInfo("pdftotext", "-bbox """ & strPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Dim psi As New ProcessStartInfo("pdftotext", "-q -bbox """ & strPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(psi)
             Dim strHtml As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
