@@ -43,8 +43,9 @@ Namespace Global.DataDynamics.ActiveReports
     Public MustInherit Class TextControl
         Inherits ARControl
 
-        ' One font per name, size and style, kept for the life of the program: a font (or its family)
-        ' left to the finalizer is freed there by libgdiplus while the UI thread draws.
+        ' One font per name, size and style, kept for the life of the program and never finalized: a
+        ' font (or its family) freed by libgdiplus on the finalizer thread, while another thread uses
+        ' fonts or the program ends, can corrupt the heap.
         Private Shared ReadOnly s_dicFonts As New Dictionary(Of String, Font)
 
         Public Property Text As String = ""
@@ -56,7 +57,11 @@ Namespace Global.DataDynamics.ActiveReports
         ''' <summary>The point font of the name, size and style, made once.</summary>
         Friend Shared Function FontOf(ByVal name As String, ByVal size As Single, ByVal style As FontStyle) As Font
             Dim strKey As String = name & "|" & size & "|" & style
-            If Not s_dicFonts.ContainsKey(strKey) Then s_dicFonts(strKey) = New Font(name, size, style, GraphicsUnit.Point)
+            If Not s_dicFonts.ContainsKey(strKey) Then
+                s_dicFonts(strKey) = New Font(name, size, style, GraphicsUnit.Point)
+                GC.SuppressFinalize(s_dicFonts(strKey))
+                GC.SuppressFinalize(s_dicFonts(strKey).FontFamily)
+            End If
             Return s_dicFonts(strKey)
         End Function
 
