@@ -190,11 +190,13 @@ Public Class ItemMasterTests
         ' Tab along the row shows each cell it reaches whole.
         sh.ActivePosition = New Position(0, 0)
         Dim lstCut As New List(Of Integer)
-        Do
+        For i As Integer = 1 To sh.MaxColumns
             Press(grd, Keys.Tab)
+            If sh.ActivePosition.Row > 0 Then Exit For
             If Not isWhole(sh.ActivePosition.Column) Then lstCut.Add(sh.ActivePosition.Column)
-        Loop While sh.ActivePosition.Row = 0
+        Next
         Assert.Empty(lstCut)
+        Assert.Equal(1, sh.ActivePosition.Row)
     End Sub
 
     <Fact>
