@@ -123,6 +123,7 @@ INSERT INTO SAT004 (KIND_CD, FLG_ID, KIND_NM, VALUE1, OUT_ORDER) VALUES
  ('BMT022.ID2', 3, '入力形式', 'チェック', 3),
  ('BMT022.ID2', 4, '入力形式', 'リストコンボ', 4),
  ('BMT022.ID2', 5, '入力形式', 'マスク', 5),
+ ('BMT022.CALC_ID', 0, '数量計算ﾊﾟﾀｰﾝ', '数量入力', 0),
  ('BMT024.FUNC_ID', 0, '単価区分', '標準', 0),
  ('BMT024.FUNC_ID', 1, '単価区分', '価格ランク', 1),
  ('BMT024.FUNC_ID', 2, '単価区分', '得意先', 2),

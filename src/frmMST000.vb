@@ -166,7 +166,7 @@ Public Class frmMST000
     ''' </remarks>
     ''' -----------------------------------------------------------------------------------'
     Private Sub btnUpDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp1.Click, btnUp2.Click, btnDown1.Click, btnDown2.Click
-        Dim lngFlgIdVal As Long
+        Dim objFlgIdVal As Object
         Dim strValue1Val As String
         Dim strValue2Val As String
         Dim intToRow As Integer
@@ -175,7 +175,7 @@ Public Class frmMST000
         ' values go into the freed row.
         Try
             '現在の行情報を退避
-            lngFlgIdVal = CLng(eshList(LIST_COL_NO.FLG_ID, eshList.ActivePosition.Row).Value)
+            objFlgIdVal = eshList(LIST_COL_NO.FLG_ID, eshList.ActivePosition.Row).Value
             strValue1Val = eshList(LIST_COL_NO.VALUE1, eshList.ActivePosition.Row).Text
             strValue2Val = eshList(LIST_COL_NO.VALUE2, eshList.ActivePosition.Row).Text
             ' -1 means no move happened. Top-row up moves and bottom-row down moves leave it at
@@ -236,7 +236,7 @@ Public Class frmMST000
 
             '空き行に行内容挿入
             If intToRow > -1 Then
-                eshList(LIST_COL_NO.FLG_ID, intToRow).Value = lngFlgIdVal
+                eshList(LIST_COL_NO.FLG_ID, intToRow).Value = objFlgIdVal
                 eshList(LIST_COL_NO.VALUE1, intToRow).Text = strValue1Val
                 eshList(LIST_COL_NO.VALUE2, intToRow).Text = strValue2Val
 

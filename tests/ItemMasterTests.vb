@@ -246,26 +246,24 @@ Public Class ItemMasterTests
             For Each c In {New With {.Col = 0, .Text = r.L1}, New With {.Col = 1, .Text = r.N1}, New With {.Col = 2, .Text = r.L2}, New With {.Col = 3, .Text = r.N2},
                            New With {.Col = 4, .Text = "1"}, New With {.Col = 5, .Text = "標準"}, New With {.Col = 6, .Text = "色"}, New With {.Col = 7, .Text = "必須入力"},
                            New With {.Col = 9, .Text = "コンボ"}, New With {.Col = 11, .Text = "1"}, New With {.Col = 41, .Text = "数量"}, New With {.Col = 42, .Text = "個"},
-                           New With {.Col = 44, .Text = "1"}, New With {.Col = 47, .Text = "0"}, New With {.Col = 50, .Text = "課税"}}
+                           New With {.Col = 44, .Text = "1"}, New With {.Col = 45, .Text = "数量入力"}, New With {.Col = 47, .Text = "0"}, New With {.Col = 50, .Text = "課税"}}
                 Type(sh, c.Col, r.Row, c.Text)
             Next
         Next
-        ' The two formula lists, typed in through the list edit of their columns.
-        For Each intCol In {45, 52}
-            Dialogs(GetType(frmMST000)) = Sub(f)
-                                              Dim mst000 = DirectCast(f, frmMST000)
-                                              Type(mst000.eshList, 1, 0, "通常")
-                                              Type(mst000.eshList, 2, 0, "A")
-                                              mst000.btnReg.PerformClick()
-                                              mst000.btnClose.PerformClick()
-                                              If mst000.Visible Then mst000.Close()
-                                          End Sub
-            sh.ActivePosition = New Position(If(intCol = 45, 44, 50), 0)
-            Press(View(sh), Keys.Right)
-            mst022.btnMst000.PerformClick()
-            Type(sh, intCol, 0, "通常")
-            Type(sh, intCol, 1, "通常")
-        Next
+        ' The quantity takes the seeded pattern (typed quantity); the price formula list is typed in through the list edit of its column.
+        Dialogs(GetType(frmMST000)) = Sub(f)
+                                          Dim mst000 = DirectCast(f, frmMST000)
+                                          Type(mst000.eshList, 1, 0, "通常")
+                                          Type(mst000.eshList, 2, 0, "A")
+                                          mst000.btnReg.PerformClick()
+                                          mst000.btnClose.PerformClick()
+                                          If mst000.Visible Then mst000.Close()
+                                      End Sub
+        sh.ActivePosition = New Position(50, 0)
+        Press(View(sh), Keys.Right)
+        mst022.btnMst000.PerformClick()
+        Type(sh, 52, 0, "通常")
+        Type(sh, 52, 1, "通常")
         ' A price row for the customer, typed in the price entry of the first item.
         Dialogs(GetType(frmMST024)) = Sub(f)
                                           Dim mst024 = DirectCast(f, frmMST024)
@@ -281,8 +279,8 @@ Public Class ItemMasterTests
         mst022.btnMst024.PerformClick()
         mst022.btnReg.PerformClick()
 
-        Assert.Equal({"登録します。よろしいですか？", "登録しました。"}, Messages.Skip(7))
-        Assert.Equal("010101|建具ドア標準|色|1|2|001,020101|家具棚標準|色|1|2|001", Scalar("SELECT GROUP_CONCAT(ITEMS_CD || '|' || ITEMS_NM || '|' || DETAIL1_TITLE || '|' || DETAIL1_ID1 || '|' || DETAIL1_ID2 || '|' || DETAIL1_PCD) FROM (SELECT * FROM BMT022 ORDER BY ITEMS_CD)"))
+        Assert.Equal({"登録します。よろしいですか？", "登録しました。"}, Messages.Skip(5))
+        Assert.Equal("010101|建具ドア標準|0|色|1|2|001,020101|家具棚標準|0|色|1|2|001", Scalar("SELECT GROUP_CONCAT(ITEMS_CD || '|' || ITEMS_NM || '|' || CALC_ID || '|' || DETAIL1_TITLE || '|' || DETAIL1_ID1 || '|' || DETAIL1_ID2 || '|' || DETAIL1_PCD) FROM (SELECT * FROM BMT022 ORDER BY ITEMS_CD)"))
         Assert.Equal("010101|2|0001|1500", Scalar("SELECT ITEMS_CD || '|' || FUNC_ID || '|' || SUBKEY_CD || '|' || CAST(PRICE1 AS INTEGER) FROM BMT024"))
         mst022.Close()
         Dim again = Open(Of frmMST022)(main, main.mnuMST022)

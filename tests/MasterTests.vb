@@ -203,14 +203,16 @@ Public Class MasterTests
     <Fact>
     Public Sub CodeList_FormulasChecked_SavedInOrder()
         OnDialog(Of frmMST000)(Sub(mst000)
-                                           Type(mst000.eshList, 1, 0, "面積")
-                                           Type(mst000.eshList, 2, 0, "A*B")
+                                           Type(mst000.eshList, 1, 0, "") ' the seeded pattern
                                            Key(mst000.eshList, Keys.Down)
-                                           Type(mst000.eshList, 1, 1, "周長")
-                                           Type(mst000.eshList, 2, 1, "(A+B)*2")
+                                           Type(mst000.eshList, 1, 1, "面積")
+                                           Type(mst000.eshList, 2, 1, "A*B")
+                                           Key(mst000.eshList, Keys.Down)
+                                           Type(mst000.eshList, 1, 2, "周長")
+                                           Type(mst000.eshList, 2, 2, "(A+B)*2")
                                            mst000.btnReg.PerformClick()
-                                           Type(mst000.eshList, 2, 1, "(A+B)*C")
-                                           Type(mst000.eshList, 1, 1, "")
+                                           Type(mst000.eshList, 2, 2, "(A+B)*C")
+                                           Type(mst000.eshList, 1, 2, "")
                                            mst000.btnUp2.PerformClick()
                                            mst000.btnReg.PerformClick()
                                            mst000.btnClose.PerformClick()
@@ -219,7 +221,7 @@ Public Class MasterTests
         mst.F_fncShow("BMT022.CALC_ID", "計算式")
         Check()
         Assert.Equal({"計算式が誤っています。「2」は登録できません。", "登録します。よろしいですか？", "登録しました。"}, Messages.Take(3))
-        Assert.Equal("周長|(A+B)*C;面積|A*B", Rows("SELECT VALUE1, VALUE2 FROM SAT004 WHERE KIND_CD = 'BMT022.CALC_ID' ORDER BY OUT_ORDER"))
+        Assert.Equal("0|数量入力|;1|周長|(A+B)*C;2|面積|A*B", Rows("SELECT FLG_ID, VALUE1, VALUE2 FROM SAT004 WHERE KIND_CD = 'BMT022.CALC_ID' ORDER BY OUT_ORDER"))
     End Sub
 
     <Fact>
