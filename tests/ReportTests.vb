@@ -108,6 +108,8 @@ Public Class ReportTests
         Assert.True(New frmREG011_01().F_fncShow("E000001", "0001", "C001", Const_Report.ESTIMATION, False))
 
         Assert.Empty(Errors())
+        ' No form is left open (a hidden print status window would keep the program from ending).
+        Assert.Empty(Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text))
         ' The estimate's two pages, then the line statement.
         Assert.Equal(3, preview.Count)
         Dim p1 = preview(0), p2 = preview(1)

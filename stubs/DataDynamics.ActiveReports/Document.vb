@@ -82,7 +82,12 @@ Namespace Global.DataDynamics.ActiveReports.Document
                         intIndex += 1
                         e.HasMorePages = intIndex < Pages.Count
                     End Sub
+                Dim objForms As Form() = Application.OpenForms.Cast(Of Form)().ToArray()
                 objPrint.Print()
+                ' Mono's status window is left hidden, not closed, at the end of the job; it would keep the program from ending.
+                For Each objForm As Form In Application.OpenForms.Cast(Of Form)().Except(objForms).ToArray()
+                    objForm.Dispose()
+                Next
             End Using
             Return True
         End Function
