@@ -98,8 +98,15 @@ Public Class frmREG010
                     Exit Sub
                 End If
             Next
+            ' The caret goes back into the box; under Mono no key reaches any control until it does. With a window
+            ' manager the window is activated again only after the message, and Mono then focuses the open screen.
+            Dim hdlFocus As EventHandler = Nothing
+            hdlFocus = Sub(objSender, ea)
+                           RemoveHandler frm.GotFocus, hdlFocus
+                           Me.BeginInvoke(New MethodInvoker(AddressOf txtSearch.Focus))
+                       End Sub
+            AddHandler frm.GotFocus, hdlFocus
             G_fncMsgBox(G_MSG_CD_I0002, MsgBoxStyle.Information, My.Application.Info.Title)
-            ' The caret goes back into the box; under Mono no key reaches any control until it does.
             txtSearch.Focus()
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)

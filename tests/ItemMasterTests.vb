@@ -152,6 +152,12 @@ Public Class ItemMasterTests
         Assert.True(sh.ContainsFocus)
         main.txtSearch.Text = "Zeta"
         Press(main.txtSearch.TextBox, Keys.Enter)
+        ' After the message the next keys go into the box, also once a window manager activates the window again
+        ' and Mono gives the open screen the focus.
+        Assert.True(main.txtSearch.Focused)
+        main.ActiveMdiChild.Focus()
+        Application.DoEvents()
+        Assert.True(main.txtSearch.Focused)
         ' A hidden column is not searched: the users' passwords.
         G_objDbClient.ExecuteNonQuery("INSERT INTO BMT001 (USER_CD, USER_NM, PSWD, DEL_FLG) VALUES ('001', 'Sato', 'secret', 0)")
         Open(Of frmMST001)(main, main.mnuMST001)
