@@ -86,6 +86,7 @@ Public Class ReportTests
         Dim pdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
         Dim pdfs As Integer = If(IO.Directory.Exists(pdfDir), IO.Directory.GetFiles(pdfDir).Length, 0)
         Dim preview As Document.Pages = Nothing
+        Dim forms As Form() = Application.OpenForms.Cast(Of Form)().ToArray()
         Dialogs(GetType(frmREG011_01)) = Sub(f)
                                               Dim dlg = DirectCast(f, frmREG011_01)
                                               Assert.Equal("内訳書", dlg.icoOuttypFlg.Text)
@@ -109,7 +110,7 @@ Public Class ReportTests
 
         Assert.Empty(Errors())
         ' No form is left open (a hidden print status window would keep the program from ending).
-        Assert.Empty(Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text))
+        Assert.Empty(Application.OpenForms.Cast(Of Form)().Except(forms).Select(Function(f) f.Text))
         ' The estimate's two pages, then the line statement.
         Assert.Equal(3, preview.Count)
         Dim p1 = preview(0), p2 = preview(1)
