@@ -187,6 +187,10 @@ Public Class MasterTests
     Public Sub ComponentKinds_Renamed_SavedWithDivisionJoined()
         Dim mst111 = Open(Of frmMST111)(Main, Main.mnuMST111)
         Assert.Equal("0|指定なし", mst111.eshList(0, 0).Text & "|" & mst111.eshList(1, 0).Text)
+        ' Both columns fit the sheet: a Tab to the name leaves the code in view.
+        Press(View(mst111.eshList), Keys.Tab)
+        Assert.Equal(1, mst111.eshList.ActivePosition.Column)
+        Assert.True(View(mst111.eshList).GetCellDisplayRectangle(0, 0, False).Width > 0, "the code column scrolled away")
         ' The code is the key that 登録 updates by: it takes no typing.
         Assert.Equal("The cell takes no typing.", Assert.Throws(Of Exception)(Sub() Type(mst111.eshList, 0, 0, "5")).Message)
         Type(mst111.eshList, 1, 0, "本体")

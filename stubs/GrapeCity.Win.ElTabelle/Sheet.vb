@@ -596,7 +596,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                     grd.ColumnCount = m_lstColumns.Count
                 End If
                 grd.RowHeadersVisible = m_objRowHeaders.Visible
-                grd.RowHeadersWidth = Math.Max(TextRenderer.MeasureText(Math.Max(m_lstRows.Count, 1).ToString, m_objRowHeaders.Font).Width + 16, 30)
+                grd.RowHeadersWidth = Math.Max(TextRenderer.MeasureText(Math.Max(m_lstRows.Count, 1).ToString, m_objRowHeaders.Font, Size.Empty, TextFormatFlags.NoPadding).Width + 8, 16)
                 Dim intWidths As Integer = If(m_objRowHeaders.Visible, grd.RowHeadersWidth, 0)
                 Dim intLastVisible As Integer = -1
                 For i As Integer = 0 To m_lstColumns.Count - 1
@@ -1400,7 +1400,8 @@ Namespace Global.GrapeCity.Win.ElTabelle
         ''' are wider than the view); with blnThumb the scroll bar's thumb follows.
         ''' </summary>
         Friend Sub ShowColumns(ByVal intFirst As Integer, ByVal intLast As Integer, ByVal blnThumb As Boolean)
-            If s_fldFirstColumn Is Nothing Then Return
+            ' Without a scroll bar every column is shown: nothing to scroll.
+            If s_fldFirstColumn Is Nothing OrElse Not HorizontalScrollBar.Visible Then Return
             Dim intShown As Integer = Math.Min(CInt(s_fldFirstColumn.GetValue(Me)), intFirst)
             ' The room for columns: the view less its row headers, vertical scroll bar and two borders.
             Dim intRoom As Integer = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - 2
