@@ -21,6 +21,9 @@ Public Module TestSupport
     Private Watcher As Timer
 
     Public Sub NewDatabase()
+        ' Mono leaves many GDI+ objects (a string format per text drawn) to the finalizer thread; finalized
+        ' while a test draws, they have crashed the test host in libgdiplus. Each test starts with none pending.
+        GC.Collect() : GC.WaitForPendingFinalizers()
         If G_objDbClient IsNot Nothing Then G_objDbClient.Close() : G_objDbClient.Dispose()
         Dim strSql As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PelreFen.sql"))
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "PelreFen.Tests", Guid.NewGuid().ToString("N"))
