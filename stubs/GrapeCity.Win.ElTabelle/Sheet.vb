@@ -1409,7 +1409,7 @@ Namespace Global.GrapeCity.Win.ElTabelle
                 intShown += 1
             Loop
             s_fldFirstColumn.SetValue(Me, intShown)
-            If blnThumb AndAlso HorizontalScrollBar.Visible Then
+            If blnThumb Then
                 ' Mono reads the thumb as the widths of all the columns left of the first one shown.
                 Dim intValue As Integer = Enumerable.Range(0, intShown).Sum(Function(i) Columns(i).Width)
                 HorizontalScrollBar.Value = Math.Max(HorizontalScrollBar.Minimum, Math.Min(intValue, HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1))
