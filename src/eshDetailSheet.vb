@@ -833,6 +833,8 @@ Public Class eshDetailSheet
 
             End If
 
+            G_fncReplacePrice = True
+
         Catch ex As Exception
             Throw
 
