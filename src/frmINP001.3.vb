@@ -87,14 +87,20 @@ Partial Public Class frmINP001
           If Not Me.icoGroupNm.SelectedItem Is Nothing Then intGroupNo = CInt(Me.icoGroupNm.SelectedItem.Value)
           G_fncSetGroupCombo(Me.icoGroupNm, Me.P_stcGroup)
           If intGroupNo > -1 AndAlso Not Me.P_stcGroup Is Nothing Then
+            blnFind = False
             For Each stcGroupItem In Me.P_stcGroup
-              ' If no group's intOldGroupNo matches, the old number is reselected unchanged.
+              ' If no group's intOldGroupNo matches, the selected group no longer exists and the selection is cleared.
               If stcGroupItem.intOldGroupNo = intGroupNo Then
                 intGroupNo = stcGroupItem.intGroupNo
+                blnFind = True
                 Exit For
               End If
             Next
-            Me.icoGroupNm.SetSelectedIndex(intGroupNo.ToString(), GrapeCity.Win.Input.TargetMember.Value)
+            If blnFind OrElse intGroupNo <= 0 Then
+              Me.icoGroupNm.SetSelectedIndex(intGroupNo.ToString(), GrapeCity.Win.Input.TargetMember.Value)
+            Else
+              Me.icoGroupNm.SelectedIndex = -1
+            End If
           End If
         End If
       End Using
@@ -247,7 +253,7 @@ Partial Public Class frmINP001
       End If
 
       '数量の入力チェック
-      If blnFalse = (Me.inuQuantityValue.Value <> 0) Then
+      If blnFalse = (Not Me.inuQuantityValue.Value Is Nothing AndAlso Me.inuQuantityValue.Value <> 0) Then
         G_fncMsgBox(Me.lblQuantityTitle.Text & "を入力してください。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
         If Me.inuQuantityValue.Enabled Then Me.inuQuantityValue.Focus()
         Exit Sub
