@@ -66,7 +66,7 @@ Partial Public Class frmINP001
             chkSalesCostFlg.Checked = (stcItemsDetail.bytSalesCostFlg = 1)
             chkTaxFlg.Checked = (stcItemsDetail.bytTaxFlg = 1)                          '課税計算
             iedDetailMemo.Text = stcItemsDetail.strDetailMemo                           'メモ
-            P_fncSetItemsDetail = False
+            P_fncSetItemsDetail = True
         Catch ex As Exception
             Throw
         End Try
