@@ -80,7 +80,7 @@ Public Class frmINP002
                 iedFormalNm2.Focus()
                 Exit Sub
             End If
-            If blnNotEntry = (iedFormalNm3.Text = "" And iedFormalNm2.BackColor = G_stcUserInfo.objNeedColor) Then
+            If blnNotEntry = (iedFormalNm3.Text = "" And iedFormalNm3.BackColor = G_stcUserInfo.objNeedColor) Then
                 G_fncMsgBox(lblFormalNm3.Text & "を入力してください。", vbExclamation, My.Application.Info.Title)
                 iedFormalNm3.Focus()
                 Exit Sub
