@@ -250,6 +250,13 @@ Public Class frmMST011
             For loopCnt As Integer = LIST_COL_NO.START_DT To eshList.MaxRows - 1
                 ' Skip
                 If eshList(LIST_COL_NO.START_DT, loopCnt).Value Is Nothing = True Then Continue For
+                If eshList(LIST_COL_NO.TAX_RATE, loopCnt).Value Is Nothing OrElse eshList(LIST_COL_NO.TAX_RATE, loopCnt).Value.ToString = "" Then
+                    G_fncMsgBox("税率を入力してください。", MsgBoxStyle.Information, My.Application.Info.Title)
+                    eshList.ActivePosition = New Position(LIST_COL_NO.TAX_RATE, loopCnt)
+                    eshList.Focus()
+                    If btnSwitch.Tag = 0 Then Call btnSwitch.PerformClick()
+                    Exit Sub
+                End If
                 ' Only the date part is compared, so two entries on the same day count as
                 ' duplicates whatever their time.
                 Dim DateWk As Date = UtilDate.ToDate(eshList(LIST_COL_NO.START_DT, loopCnt).Value).Date
