@@ -608,30 +608,33 @@ Public Class frmMST022
             eshList.Redraw = True
 
             'excel出力
-            Call G_fncExcelOutput(Me.eshList, Me.P_fncGetMasterExcelName())
+            Try
+                Call G_fncExcelOutput(Me.eshList, Me.P_fncGetMasterExcelName())
+            Finally
 
-            eshList.Redraw = False
+                eshList.Redraw = False
 
-            ' Restores the on-screen layout, with combo columns visible and _NM columns hidden,
-            ' matching P_fncSheetFormat.
-            For intGroup = 1 To D_COUNT
-                eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID1).Hidden = False
-                eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID1_NM).Hidden = True
+                ' Restores the on-screen layout, with combo columns visible and _NM columns hidden,
+                ' matching P_fncSheetFormat.
+                For intGroup = 1 To D_COUNT
+                    eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID1).Hidden = False
+                    eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID1_NM).Hidden = True
 
-                eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID2).Hidden = False
-                eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID2_NM).Hidden = True
-            Next
-            eshList.Columns(LIST_COL_NO.QUANTITY_UNIT).Hidden = False
-            eshList.Columns(LIST_COL_NO.QUANTITY_UNIT_NM).Hidden = True
+                    eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID2).Hidden = False
+                    eshList.Columns(D_COL * intGroup + LIST_COL_NO.DETAIL_ID2_NM).Hidden = True
+                Next
+                eshList.Columns(LIST_COL_NO.QUANTITY_UNIT).Hidden = False
+                eshList.Columns(LIST_COL_NO.QUANTITY_UNIT_NM).Hidden = True
 
-            eshList.Columns(LIST_COL_NO.CALC_ID).Hidden = False
-            eshList.Columns(LIST_COL_NO.CALC_ID_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.CALC_ID).Hidden = False
+                eshList.Columns(LIST_COL_NO.CALC_ID_NM).Hidden = True
 
-            eshList.Columns(LIST_COL_NO.TAX_FLG).Hidden = False
-            eshList.Columns(LIST_COL_NO.TAX_FLG_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.TAX_FLG).Hidden = False
+                eshList.Columns(LIST_COL_NO.TAX_FLG_NM).Hidden = True
 
-            eshList.Columns(LIST_COL_NO.PRICE_CALC_ID).Hidden = False
-            eshList.Columns(LIST_COL_NO.PRICE_CALC_ID_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.PRICE_CALC_ID).Hidden = False
+                eshList.Columns(LIST_COL_NO.PRICE_CALC_ID_NM).Hidden = True
+            End Try
         Catch ex As Exception
             Call G_fncMsgBox(Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         Finally
@@ -763,6 +766,9 @@ Public Class frmMST022
                     ' The row's prices are replaced only when the dialog returns True.
                     If frmMST024.F_fncShow(clsPriceMaster, clsItemsMaster) Then
                         eshList.Rows(intRow).Tag = clsPriceMaster
+
+                        'フラグON
+                        F_UpdateFlg = True
                     End If
                 End Using
             End If
