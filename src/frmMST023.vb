@@ -699,7 +699,7 @@ Public Class frmMST023
             G_fncSetTextEditor(eshList, LIST_COL_NO.PCD_NM, 40, ImeMode.Hiragana, False)
             G_fncSetTextEditor(eshList, LIST_COL_NO.DETAIL_CODE, 3, ImeMode.Disable, True)
             G_fncSetTextEditor(eshList, LIST_COL_NO.DETAIL_CODE_NM, 20, ImeMode.Hiragana, False)
-            G_fncSetTextEditor(eshList, LIST_COL_NO.CHILD_DETAIL_PCD_NM, 3, ImeMode.Disable, True)
+            G_fncSetTextEditor(eshList, LIST_COL_NO.CHILD_DETAIL_PCD, 3, ImeMode.Disable, True)
             G_fncSetLabelEditor(eshList, LIST_COL_NO.CHILD_DETAIL_PCD_NM)
             G_fncSetTextEditor(eshList, LIST_COL_NO.MEMO, 100, ImeMode.Hiragana, False)
             ' 行を削除して空行をつくる
