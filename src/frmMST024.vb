@@ -395,9 +395,9 @@ End_Sub:
                         'サブキーコードが空の場合、チェックしない
                         If eshList(LIST_COL_NO.SUBKEY_CD, intRow).Text <> "" Then
                             '保持データはサブキーコードのみと決定。
-                            eshList(LIST_COL_NO.SUBKEY_CD, intRow).Text = eshList(intCol, intRow).Text.PadLeft(3, "0"c)
-                            ' Customer codes are zero padded on the left to 3 characters (for
-                            ' example "7" becomes "007") and then looked up. An unknown code
+                            eshList(LIST_COL_NO.SUBKEY_CD, intRow).Text = eshList(intCol, intRow).Text.PadLeft(4, "0"c)
+                            ' Customer codes are zero padded on the left to 4 characters (for
+                            ' example "7" becomes "0007") and then looked up. An unknown code
                             ' empties the code as well, so the row fails the OK check.
                             eshList(LIST_COL_NO.SUBKEY_NM, intRow).Text = G_fncGetMasterName(MASTER_NO.CUST, eshList(LIST_COL_NO.SUBKEY_CD, intRow).Text)
 
