@@ -230,6 +230,7 @@ Public Class frmMST111
             ' The error is rethrown so the caller's handler shows the message.
             Throw
         Finally
+            eshList.Redraw = True
             Me.Cursor = Cursors.Default
         End Try
 
