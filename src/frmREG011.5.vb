@@ -306,6 +306,7 @@ Partial Public Class frmREG011
 
                     Me.eshDetail.G_fncDelDetail(Me.eshDetail.ActivePosition.Row, True)
                     Me.P_fncDetailSum()
+                    Me.F_UpdateFlg = True
 
                 End If
             End If
@@ -332,6 +333,7 @@ Partial Public Class frmREG011
                     ' again over the empty sheet.
                     Me.eshDetail.MaxRows = 0
                     Me.P_fncDetailSum()
+                    Me.F_UpdateFlg = True
 
                 End If
             End If
@@ -575,6 +577,8 @@ Partial Public Class frmREG011
                 End If
 
             End If
+
+            Return True
 
         Catch ex As Exception
             ' Unlike the event handlers, this rethrows, so the caller decides how to report the
