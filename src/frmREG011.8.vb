@@ -524,7 +524,7 @@ Partial Public Class frmREG011
             Using dbDataReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader(sb.ToString())
 
                 If dbDataReader.Read() Then
-                    If lngNo >= UtilNumber.ToLong(dbDataReader("END_NO")) Then
+                    If UtilNumber.ToLong(dbDataReader("CRNT_NO")) >= UtilNumber.ToLong(dbDataReader("END_NO")) Then
                         lngNo = UtilNumber.ToLong(dbDataReader("START_NO"))
                     Else
                         ' The next number is CRNT_NO plus 1, and it is written back as CRNT_NO
