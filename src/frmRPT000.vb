@@ -40,12 +40,13 @@ Partial Public Class frmRPT000
                         Handles Me.Load
         Dim intIndex As Integer             '追加インデックス
         Dim strName As String               '文字列バッファ
+        Dim objDocument As DataDynamics.ActiveReports.ActiveReport = Nothing
 
         Try
 
             ' A throwaway report is created only to read the default printer name, which decides
             ' the initial selection below.
-            Dim objDocument As _
+            objDocument = _
               New DataDynamics.ActiveReports.ActiveReport()
 
             Me.Cursor = Cursors.WaitCursor
@@ -64,8 +65,6 @@ Partial Public Class frmRPT000
 
             Next
 
-            objDocument.Dispose()
-
             chkProperty.Checked = False
 
             Exit Sub
@@ -78,6 +77,9 @@ Partial Public Class frmRPT000
                              My.Application.Info.Title)
 
         Finally
+            If objDocument IsNot Nothing Then
+                objDocument.Dispose()
+            End If
             Me.Cursor = Cursors.Default
         End Try
     End Sub
