@@ -142,6 +142,7 @@ Public Class frmSRC011
         Finally
             ' The count is refreshed here in Finally, so it matches the grid whether the query
             ' succeeded or failed.
+            eshList.Redraw = True
             G_fncSetCount(Me.lblCount, Me.eshList)
             Cursor = Cursors.Default
         End Try
