@@ -361,6 +361,7 @@ Public Class frmSRC012
             ' This runs on every path: success, early exit and error. The count therefore always
             ' matches what the sheet holds.
             Call G_fncSetCount(Me.lblCount, Me.eshList)
+            Me.eshList.Redraw = True
             Me.Cursor = Cursors.Default
         End Try
 
