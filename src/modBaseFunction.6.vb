@@ -355,6 +355,8 @@ Partial Public Module modBaseFunction
                 Next
             End If
 
+            G_fncSetGroupCombo = True
+
         Catch ex As Exception
             Throw
         End Try
@@ -448,7 +450,7 @@ Partial Public Module modBaseFunction
             ' The right side is trimmed before the left, so intRightColumn still counts from the
             ' original first column. A value of -1 or 0 leaves the right side untouched.
             If intRightColumn > 0 AndAlso intRightColumn < shsSheet.MaxColumns - 1 Then
-                shsSheet.RemoveColumn(intRightColumn + 1, shsSheet.MaxColumns - intRightColumn, False)
+                shsSheet.RemoveColumn(intRightColumn + 1, shsSheet.MaxColumns - intRightColumn - 1, False)
             End If
 
             ' Removes the first intLeftColumn columns, e.g. 2 drops columns 0 and 1.
