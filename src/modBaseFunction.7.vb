@@ -586,18 +586,17 @@ Partial Public Module modBaseFunction
 
         Try
             'セルのエディタをcastし、オブジェクト取得'
-            Using editSupComboTarget As GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor = CType(objCell.Editor, GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor)
-                ' The search starts at -1 so every item is searched, and the match is made on the
-                ' member given by objTargetMember.
-                intSelectedIndex = editSupComboTarget.FindStringExact(strValue, -1, objTargetMember)
-                ' If no item matches, the cell gets index 0 and the first item is selected, not an
-                ' empty selection.
-                If intSelectedIndex = -1 Then
-                    objCell.Value = 0
-                Else
-                    objCell.Value = intSelectedIndex
-                End If
-            End Using
+            Dim editSupComboTarget As GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor = CType(objCell.Editor, GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor)
+            ' The search starts at -1 so every item is searched, and the match is made on the
+            ' member given by objTargetMember.
+            intSelectedIndex = editSupComboTarget.FindStringExact(strValue, -1, objTargetMember)
+            ' If no item matches, the cell gets index 0 and the first item is selected, not an
+            ' empty selection.
+            If intSelectedIndex = -1 Then
+                objCell.Value = 0
+            Else
+                objCell.Value = intSelectedIndex
+            End If
 
         Catch ex As Exception
             Throw
@@ -697,9 +696,9 @@ Partial Public Module modBaseFunction
 
                         For intIndex2 = NUM_I_ZERO To stcSetItemsCheck2.Length - NUM_I_ONE
                             ' Each set code is compared with the leading characters of every item
-                            ' code in the same array, so "AB" matches "AB123". Every item code
-                            ' must be at least as long as the set code, or Substring throws.
-                            If stcSetItemsCheck1(intIndex1).strSetItemsCd = stcSetItemsCheck2(intIndex2).strItemsCd.Substring(NUM_I_ZERO, stcSetItemsCheck1(intIndex1).strSetItemsCd.Length) Then
+                            ' code in the same array, so "AB" matches "AB123". An item code
+                            ' shorter than the set code does not match.
+                            If stcSetItemsCheck2(intIndex2).strItemsCd.StartsWith(stcSetItemsCheck1(intIndex1).strSetItemsCd, StringComparison.Ordinal) Then
                                 blnExist = True
                                 Exit For
                             End If
