@@ -144,11 +144,11 @@ Partial Public Module modBaseFunction
 
             For Each stsControl As Control In objArgs.Controls
 
-                ' Only the direct children of objArgs have Visible set here.
+                ' Visible is set on each child, and recursion reaches nested controls.
                 stsControl.Visible = blnVisible
 
                 If stsControl.HasChildren Then
-                    Call G_fncClearControl(stsControl)
+                    Call G_fncControlVisible(stsControl, blnVisible)
                 End If
             Next
 
