@@ -934,11 +934,16 @@ Public Module modBaseStructure
             strNameNm = ""
             strSubCodeNm = ""
             strSubNameNm = ""
+            strClassCodeNm = ""
+            strClassNameNm = ""
             strTableNm = ""
+            strSubTableNm = ""
             strCodeColNm = ""
             strNameColNm = ""
             strSubCodeColNm = ""
             strSubNameColNm = ""
+            strClassCodeColNm = ""
+            strClassNameColNm = ""
             ' blnDelFlg starts True, meaning by its own comment that the master has a delete flag
             ' unless a caller sets False.
             blnDelFlg = True
