@@ -38,6 +38,10 @@ Public Class rptREG011
 	''' Estimate key and print modes. It must be set before Run, because ReportStart reads it.
 	''' </summary>
 	Private P_stcNoStructure As NoStructure ' 伝票番号
+	''' <summary>
+	''' Set when ReportStart fails, so G_fncGetDocument reports failure instead of success.
+	''' </summary>
+	Private P_blnStartError As Boolean = False
 #End Region
 
 #Region "レポートコントロール"
@@ -763,6 +767,7 @@ Public Class rptREG011
             objDataSet.Dispose()
 
         Catch ex As Exception
+            P_blnStartError = True
             Call G_fncMsgBox(My.Application.Info.Title & "でエラーが発生しました。" & vbCrLf &
                     "内容：" & ex.Message,
                     MsgBoxStyle.Critical,
@@ -908,9 +913,10 @@ Public Class rptREG011
             Me.Document.Printer.DocumentName = strReportTitle
 
             ' 帳票の表示処理
+            P_blnStartError = False
             Run()
 
-            G_fncGetDocument = True
+            G_fncGetDocument = Not P_blnStartError
 
         Catch ex As Exception
             Call G_fncMsgBox(My.Application.Info.Title & "でエラーが発生しました。" & vbCrLf &
