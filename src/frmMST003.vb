@@ -234,24 +234,27 @@ Public Class frmMST003
             eshList.Redraw = True
 
             '// Excel出力
-            G_fncExcelOutput(eshList, P_fncGetMasterExcelName)
+            Try
+                G_fncExcelOutput(eshList, P_fncGetMasterExcelName)
+            Finally
 
-            eshList.Redraw = False
+                eshList.Redraw = False
 
-            eshList.Columns(LIST_COL_NO.ZIP_CD_TEXT).Hidden = True
-            eshList.Columns(LIST_COL_NO.OUTTYP_FLG_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.TAX_FLG_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.TAX_UNIT_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.TAX_ROUND_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.UNSETTLE_FLG_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.ZIP_CD).Hidden = False
-            eshList.Columns(LIST_COL_NO.OUTTYP_FLG).Hidden = False
-            eshList.Columns(LIST_COL_NO.TAX_FLG).Hidden = False
-            eshList.Columns(LIST_COL_NO.TAX_UNIT).Hidden = False
-            eshList.Columns(LIST_COL_NO.TAX_ROUND).Hidden = False
-            eshList.Columns(LIST_COL_NO.UNSETTLE_FLG).Hidden = False
+                eshList.Columns(LIST_COL_NO.ZIP_CD_TEXT).Hidden = True
+                eshList.Columns(LIST_COL_NO.OUTTYP_FLG_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.TAX_FLG_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.TAX_UNIT_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.TAX_ROUND_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.UNSETTLE_FLG_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.ZIP_CD).Hidden = False
+                eshList.Columns(LIST_COL_NO.OUTTYP_FLG).Hidden = False
+                eshList.Columns(LIST_COL_NO.TAX_FLG).Hidden = False
+                eshList.Columns(LIST_COL_NO.TAX_UNIT).Hidden = False
+                eshList.Columns(LIST_COL_NO.TAX_ROUND).Hidden = False
+                eshList.Columns(LIST_COL_NO.UNSETTLE_FLG).Hidden = False
 
-            eshList.Redraw = True
+                eshList.Redraw = True
+            End Try
 
             Exit Sub
 
@@ -432,6 +435,7 @@ Public Class frmMST003
         Catch ex As Exception
             G_fncMsgBox(MyBase.Text & "でエラーが発生しました。" & ControlChars.CrLf & "内容：" & ex.Message, 16, My.Application.Info.Title)
         Finally
+            eshList.Redraw = True
             Me.Cursor = Cursors.Default
         End Try
 

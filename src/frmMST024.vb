@@ -519,23 +519,26 @@ End_Sub:
             'ファイル名を設定する
             '保存先のフォルダ作成に必要な項目、マスタを設定毎に格納
 
-            G_fncExcelOutput(eshList, P_fncGetMasterExcelName)
+            Try
+                G_fncExcelOutput(eshList, P_fncGetMasterExcelName)
 
-            '************************************************************************************
+                '************************************************************************************
+            Finally
 
-            '名称 列 制御
-            eshList.Redraw = False
-            ' Restores the editing layout after export: combos shown, text copies hidden.
-            eshList.Columns(LIST_COL_NO.FUNC_ID).Hidden = False
-            eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Hidden = True
-            eshList.Columns(LIST_COL_NO.QUANTITY_DC_ID).Hidden = False
-            eshList.Columns(LIST_COL_NO.QUANTITY_DC_ID_NM).Hidden = True
-            For intLoop01 As Integer = 1 To D_COUNT
-                eshList.Columns(LIST_COL_NO.DETAIL_DC_ID + intLoop01 * D_COL).Hidden = False
-                eshList.Columns(LIST_COL_NO.DETAIL_DC_ID_NM + intLoop01 * D_COL).Hidden = True
-                eshList.Columns(LIST_COL_NO.DETAIL_VALUE + intLoop01 * D_COL).Hidden = False
-                eshList.Columns(LIST_COL_NO.DETAIL_VALUE_NM + intLoop01 * D_COL).Hidden = True
-            Next
+                '名称 列 制御
+                eshList.Redraw = False
+                ' Restores the editing layout after export: combos shown, text copies hidden.
+                eshList.Columns(LIST_COL_NO.FUNC_ID).Hidden = False
+                eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Hidden = True
+                eshList.Columns(LIST_COL_NO.QUANTITY_DC_ID).Hidden = False
+                eshList.Columns(LIST_COL_NO.QUANTITY_DC_ID_NM).Hidden = True
+                For intLoop01 As Integer = 1 To D_COUNT
+                    eshList.Columns(LIST_COL_NO.DETAIL_DC_ID + intLoop01 * D_COL).Hidden = False
+                    eshList.Columns(LIST_COL_NO.DETAIL_DC_ID_NM + intLoop01 * D_COL).Hidden = True
+                    eshList.Columns(LIST_COL_NO.DETAIL_VALUE + intLoop01 * D_COL).Hidden = False
+                    eshList.Columns(LIST_COL_NO.DETAIL_VALUE_NM + intLoop01 * D_COL).Hidden = True
+                Next
+            End Try
 
         Catch objException As System.Exception
 
