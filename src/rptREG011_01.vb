@@ -37,6 +37,7 @@ Public Class rptREG011_01
     ''' </summary>
     Private P_intPageCnt As Integer             'ページ数
     Private P_stcNoStructure As NoStructure     '帳票情報
+    Private P_blnStartError As Boolean          'Set when ReportStart fails
 
     Private WithEvents PageHeader As DataDynamics.ActiveReports.PageHeader
     Private WithEvents Detail As DataDynamics.ActiveReports.Detail
@@ -665,6 +666,7 @@ Public Class rptREG011_01
             dtsDetail.Dispose()
 
         Catch ex As Exception
+            P_blnStartError = True
             Dim strMsg As String = My.Application.Info.Title & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message
             G_fncMsgBox(strMsg, MsgBoxStyle.Critical, My.Application.Info.Title)
         End Try
@@ -753,11 +755,12 @@ Public Class rptREG011_01
             Document.Printer.DocumentName = strReportTitle
 
             '帳票を実行
+            P_blnStartError = False
             Me.Run()
 
             ' Errors inside the report's event handlers are shown there and do not reach this
-            ' Catch, so True means only that Run returned.
-            G_fncRunDocument = True
+            ' Catch; a failed ReportStart makes the result False, so its empty pages are not added.
+            G_fncRunDocument = Not P_blnStartError
 
         Catch ex As Exception
             Dim strMsg As String = My.Application.Info.Title & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message
