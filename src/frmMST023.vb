@@ -790,6 +790,7 @@ Public Class frmMST023
             End If
             'データ追加時フラグ解除
             F_UpdateFlg = False
+            P_fncDisp = True
         Catch ex As Exception
             '例外が発生したとき
             Throw
