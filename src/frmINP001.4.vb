@@ -206,7 +206,7 @@ Partial Public Class frmINP001
 			o_stcItemsDetail.strItemsCd = iedItemsCd.Text
 			o_stcItemsDetail.strItemsNm = lblItemsNm.Text
 
-			o_stcItemsDetail.lngQuantityValue = inuQuantityValue.Value
+			o_stcItemsDetail.lngQuantityValue = TORVAVIK.Common.Utility.UtilNumber.ToLong(inuQuantityValue.Value)
 
 			' The five detail values are read only from the edit boxes, even when a number, combo
 			' or mask control is the one shown. Another control's value reaches the line only
