@@ -120,6 +120,16 @@ Public Class EstimateTests
         Assert.Equal({G_MSG_CD_Q0002, G_MSG_CD_I0003}, Messages)
         Assert.Equal("4000,3800", Scalar("SELECT EST_PRICE || ',' || EST_SUM FROM BDT012"))
         Assert.Equal("20", Scalar("SELECT QUANTITY_VALUE FROM BDT013 WHERE DETAIL_NO = 1"))
+        ' A deleted line is a change too: closing asks first.
+        reg.Close()
+        reg = Open(Main.mnuEstUpdate, 0)
+        reg.btnTabDetail.PerformClick()
+        reg.eshDetail.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, 0)
+        reg.btnDetailDel.PerformClick()
+        Answers.Enqueue(DialogResult.No)
+        reg.Close()
+        Assert.Equal("保存されていません。よろしいですか？", Messages.Last())
+        Assert.False(reg.IsDisposed)
     End Sub
 
     <Fact>
@@ -257,7 +267,7 @@ Public Class EstimateTests
     End Sub
 
     <Fact>
-    Public Sub Register_ChecksCustomerLinesAndDates()
+    Public Sub Register_ChecksCustomerLinesQuantityAndDates()
         Dim reg = DirectCast(Main.MdiChildren.Single(), frmREG011)
         reg.btnReg.PerformClick()
         Type(reg.iedCustCd, "0001", reg.iedBrandNm)
@@ -265,13 +275,15 @@ Public Class EstimateTests
         reg.btnReg.PerformClick()
         reg.idaValidDt.Value = reg.idaEstDt.Value.AddDays(-1)
         reg.btnTabDetail.PerformClick()
-        AddLines(reg, {}, {"A00002", 1, 0})
+        AddLines(reg, {}, {"A00002", "", 0}, {"A00002", 1, 0})
         reg.btnReg.PerformClick()
 
-        Assert.Equal(3, Messages.Count)
+        Assert.Equal(4, Messages.Count)
         Assert.Equal(reg.lblCust.Text & G_MSG_CD_W0001, Messages(0))
         Assert.Equal("１件以上の明細を入力してください。", Messages(1))
-        Assert.Contains(reg.lblValidDt.Text, Messages(2))
+        Assert.Equal("数量を入力してください。", Messages(2))
+        Assert.Equal(2, reg.eshDetail.MaxRows)
+        Assert.Contains(reg.lblValidDt.Text, Messages(3))
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM BDT011"))
     End Sub
 

@@ -274,7 +274,7 @@ Public Class ItemMasterTests
         Dialogs(GetType(frmMST024)) = Sub(f)
                                           Dim mst024 = DirectCast(f, frmMST024)
                                           Type(mst024.eshList, 0, 0, "得意先")
-                                          Type(mst024.eshList, 2, 0, "0001")
+                                          Type(mst024.eshList, 2, 0, "1")
                                           Type(mst024.eshList, 4, 0, "指定なし")
                                           Type(mst024.eshList, 7, 0, "指定なし")
                                           Type(mst024.eshList, 27, 0, "1500")
@@ -293,6 +293,13 @@ Public Class ItemMasterTests
         Assert.Equal({"01", "建具", "01", "ドア", "01", "標準", "色", "必須入力", "コンボ", "001", "色"}, {0, 1, 2, 3, 4, 5, 6, 7, 9, 11, 12}.Select(Function(c) again.eshList.Cells(c, 0).Text))
         Assert.Equal("02", again.eshList.Cells(0, 1).Text)
         Assert.NotNull(again.eshList.Rows(0).Tag)
+        ' Prices taken from the price entry are a change: closing asks first.
+        Dialogs(GetType(frmMST024)) = Sub(f) DirectCast(f, frmMST024).btnOk.PerformClick()
+        again.eshList.ActivePosition = New Position(0, 0)
+        again.btnMst024.PerformClick()
+        Answers.Enqueue(DialogResult.No)
+        again.Close()
+        Assert.Equal("保存されていません。よろしいですか？", Messages.Last())
     End Sub
 
     ' ---- the rules the jobs rest on ----
@@ -368,7 +375,7 @@ Public Class ItemMasterTests
     End Sub
 
     <Fact>
-    Public Sub CompanyRates_SameDayTwice_IsRefused()
+    Public Sub CompanyRates_SameDayTwiceOrNoRate_IsRefused()
         Dim mst011 = Open(Of frmMST011)(main, main.mnuMST011)
         Dim sh = mst011.eshList
         mst011.iedAddress1.Text = "東京都"
@@ -377,7 +384,9 @@ Public Class ItemMasterTests
         Press(View(sh), Keys.Down)
         Type(sh, 0, sh.MaxRows - 1, "2019/10/01")
         mst011.btnReg.PerformClick()
-        Assert.Equal({"同じ日付は登録できません。"}, Messages)
+        Type(sh, 0, sh.MaxRows - 1, "2035/01/01")
+        mst011.btnReg.PerformClick()
+        Assert.Equal({"同じ日付は登録できません。", "税率を入力してください。"}, Messages)
         Assert.Equal("4", Scalar("SELECT COUNT(*) FROM BMT014"))
     End Sub
 
