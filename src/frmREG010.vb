@@ -138,7 +138,7 @@ Public Class frmREG010
             frm.ShowDialog(Me)
         End Using
         If G_stcUserInfo.strUserCd = "" Then Me.Close()
-        ' 構成品追加 chooses another kind, which the trial edition locks (frmREG011.6.vb).
+        ' 構成品追加 chooses another kind, which the trial edition locks (frmREG011.ScreenControl.vb).
         mnuEstKindIns.Enabled = (G_stcUserInfo.bytPelreFenType <> PELREFEN_TYPE.Trial)
         Return True
     End Function

@@ -5,7 +5,7 @@ Option Explicit On
 Namespace Global.TORVAVIK.Common
 
     ''' <summary>
-    ''' Constants used unqualified by the program (modBaseFunction.vb, modBaseFunction.7.vb).
+    ''' Constants used unqualified by the program (modBaseFunction.vb, modBaseFunction.SheetsAndUtilities.vb).
     ''' They must be Const: NUM_I_NEGATIVE_ONE is an Optional parameter default.
     ''' </summary>
     Public Module modCommonConst
