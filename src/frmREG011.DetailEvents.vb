@@ -38,8 +38,8 @@ Partial Public Class frmREG011
                 With objfrm
 
                     'ポップアップ表示
-                    Dim stcReturn As frmINP002.Inp002_Return = .F_fncShow(CType(Me.lblCustNm, TORVAVIK.Win.Controls.LabelEx).Text, _
-                                                                          CType(Me.iedFormalNm1, TORVAVIK.Win.Controls.EditEx).Text, _
+                    Dim stcReturn As frmINP002.Inp002_Return = .F_fncShow(Me.lblCustNm.Text, _
+                                                                          Me.iedFormalNm1.Text, _
                                                                           Me.P_strFormalNm2, _
                                                                           Me.P_strFormalNm3, _
                                                                           Not Me.iedFormalNm1.Enabled)
@@ -47,7 +47,7 @@ Partial Public Class frmREG011
                     If stcReturn.blnReturn Then
                         ' The three remark texts are replaced only on OK; cancelling keeps the
                         ' current ones.
-                        CType(Me.iedFormalNm1, TORVAVIK.Win.Controls.EditEx).Text = stcReturn.strFormalNm1
+                        Me.iedFormalNm1.Text = stcReturn.strFormalNm1
                         Me.P_strFormalNm2 = stcReturn.strFormalNm2
                         Me.P_strFormalNm3 = stcReturn.strFormalNm3
                     End If
@@ -101,8 +101,8 @@ Partial Public Class frmREG011
                     Dim stcReturn As frmLST000.Lst000_Return = .F_fncShow(1, "", "", "", False)
 
                     If stcReturn.blnReturn Then
-                        CType(iedStaffCd, TORVAVIK.Win.Controls.EditEx).Text = stcReturn.strCode
-                        CType(lblStaffNm, TORVAVIK.Win.Controls.LabelEx).Text = stcReturn.strName
+                        iedStaffCd.Text = stcReturn.strCode
+                        lblStaffNm.Text = stcReturn.strName
                     End If
 
                 End With
@@ -131,7 +131,7 @@ Partial Public Class frmREG011
             ' The name lookup runs only after the code was edited. The flag is always cleared
             ' afterwards, so leaving the field again without an edit does no lookup.
             If Me.P_blnChangeFlg Then
-                CType(Me.lblStaffNm, TORVAVIK.Win.Controls.LabelEx).Text = G_fncCodeToName(MASTER_NO.USER, Me.iedStaffCd, Me.btnStaffCd.Text, "")
+                Me.lblStaffNm.Text = G_fncCodeToName(MASTER_NO.USER, Me.iedStaffCd, Me.btnStaffCd.Text, "")
             End If
 
             Me.P_blnChangeFlg = False
@@ -181,8 +181,8 @@ Partial Public Class frmREG011
             Dim stcData As New ItemsDetail
             ' The new line carries the customer code and price rank from the header, so that the
             ' entry form can price it.
-            stcData.strCustCd = CType(Me.iedCustCd, TORVAVIK.Win.Controls.EditEx).Text
-            stcData.strPriceRankCd = CType(Me.lblPriceRankCd, TORVAVIK.Win.Controls.LabelEx).Text
+            stcData.strCustCd = Me.iedCustCd.Text
+            stcData.strPriceRankCd = Me.lblPriceRankCd.Text
 
             '見積内訳入力フォームオープン
             Using objfrm As New frmINP001
@@ -374,8 +374,8 @@ Partial Public Class frmREG011
             ' afterwards.
             Me.eshDetail.Redraw = False
 
-            Me.eshDetail.G_fncReplacePrice(CType(Me.iedCustCd, TORVAVIK.Win.Controls.EditEx).Text, _
-                                           CType(Me.lblPriceRankCd, TORVAVIK.Win.Controls.LabelEx).Text, _
+            Me.eshDetail.G_fncReplacePrice(Me.iedCustCd.Text, _
+                                           Me.lblPriceRankCd.Text, _
                                            G_stcUserInfo.bytTaxRound, _
                                            False, _
                                            1)
@@ -479,21 +479,21 @@ Partial Public Class frmREG011
                 ' outside 0 to 999. The length test catches "1000", and the range test catches
                 ' "-12", which is only three characters long. Totals are recalculated only for a
                 ' value that passes.
-                If Not IsNumeric(CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text) _
-                   OrElse Len(CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text) > 3 _
-                   OrElse Not (UtilNumber.ToInt(CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text) <= 999 _
-                               AndAlso UtilNumber.ToInt(CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text) >= 0) Then
-                    CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text = ""
+                If Not IsNumeric(Me.icoSalesCostRate.Text) _
+                   OrElse Len(Me.icoSalesCostRate.Text) > 3 _
+                   OrElse Not (UtilNumber.ToInt(Me.icoSalesCostRate.Text) <= 999 _
+                               AndAlso UtilNumber.ToInt(Me.icoSalesCostRate.Text) >= 0) Then
+                    Me.icoSalesCostRate.Text = ""
                 Else
 
                     ' The typed text is saved before P_fncSumCalc and written back afterwards, so
                     ' the rate the user entered is what stays shown, whatever the recalculation
                     ' writes to this combo.
-                    Dim tmpText As String = CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text
+                    Dim tmpText As String = Me.icoSalesCostRate.Text
 
                     P_fncSumCalc()
 
-                    CType(Me.icoSalesCostRate, TORVAVIK.Win.Controls.ComboEx).Text = tmpText
+                    Me.icoSalesCostRate.Text = tmpText
 
                 End If
 
