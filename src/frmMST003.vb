@@ -422,9 +422,6 @@ Public Class frmMST003
 
                     '// 画面コントロール初期化
                     P_fncDisp()
-
-                    '// 画面描画再開
-                    eshList.Redraw = True
                 Catch ex As Exception
                     '// ロールバック
                     G_objDbClient.Rollback()

@@ -219,9 +219,6 @@ Public Class frmMST111
 
             G_fncSqlToSheet(builder.ToString, eshList, True, -1, -1)
 
-            'スプレッド再表示
-            eshList.Redraw = True
-
             ' The flag is cleared only after a full reload, so a failed reload still warns on
             ' close.
             Me.F_UpdateFlg = False

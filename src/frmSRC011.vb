@@ -135,8 +135,6 @@ Public Class frmSRC011
             ' At most P_SEARCH_MAX_CNT rows are loaded into the sheet.
             G_fncSqlToSheet(strSQL.ToString, Me.eshList, True, SearchMode.CellLock, P_SEARCH_MAX_CNT)
 
-            eshList.Redraw = True
-
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         Finally

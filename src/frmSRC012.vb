@@ -349,8 +349,6 @@ Public Class frmSRC012
             ' At most P_SEARCH_MAX_CNT rows (5000) are loaded into the sheet.
             Call G_fncSqlToSheet(strBuf.ToString(), Me.eshList, True, 32, P_SEARCH_MAX_CNT)
 
-            Me.eshList.Redraw = True
-
         Catch ex As Exception
             '例外が発生した時の処理
             Call G_fncMsgBox( _
