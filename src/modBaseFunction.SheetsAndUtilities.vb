@@ -312,7 +312,7 @@ Partial Public Module modBaseFunction
         Dim datSettleD As Date
         Dim intCalSettleYear As Integer
         Dim intSettleYear As Integer
-        Dim stcCompanyMaster As CompanyMaster
+        Dim stcCompanyMaster As New CompanyMaster("")
 
         Dim strSettleYear As String
         Dim strSettleMonth As String

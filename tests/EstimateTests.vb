@@ -303,6 +303,8 @@ Public Class EstimateTests
         Assert.Equal(strYy & "00042", Scalar("SELECT CRNT_NO FROM SAT002"))
         Assert.Contains(G_MSG_CD_W0017, Messages)
         Assert.Equal("1", Scalar("SELECT APPROVAL_FLG FROM BDT012"))
+        G_objDbClient.ExecuteNonQuery("UPDATE BMT011 SET SETTLE_M = 12, SETTLE_D = '31'")
+        Assert.Equal(2024, G_fncGetSettleYear(#11/15/2024#, 0))
     End Sub
 
     <Fact>
